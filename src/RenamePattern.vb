@@ -71,7 +71,7 @@ Public Class RenamePattern
             End Set
         End Property
     End Structure
-    Private _RenameKind() As RenameKindStructure
+    Private _RenameKind(RenameProcessCount - 1) As RenameKindStructure
     ''' <summary>
     ''' The elements are structures held in an array, so _RenameKind(i).Index changes the stored
     ''' element itself. i must lie within the array, or these properties throw.

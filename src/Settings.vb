@@ -42,7 +42,7 @@ Public Class Settings
     'ウィンドウサイズ
     Private _WindowState As FormWindowState = FormWindowState.Normal
     'リネームパターン名
-    Private _RenamePattern As String() = {"[フォルダ名]+ファイル名", "撮影日時+連番", "連番", "", "", "", "", "", "", ""}
+    Private _RenamePattern As String() = {"[フォルダ名]+ファイル名", "撮影日時+連番", "連番", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
     'リネームパターンカウント
     Private _RenamePatternCount As Integer = 10
     '隠しファイルの対象
@@ -323,8 +323,8 @@ Public Class Settings
     End Property
 
     ''' <summary>
-    ''' Default indexed property over the pattern array. The default array has ten entries, so Index
-    ''' must be 0 to 9, and a loaded file brings its own array length. RenamePatternCount is stored
+    ''' Default indexed property over the pattern array. The default array has twenty entries, the
+    ''' most patterns dlgOption allows, and a loaded file brings its own array length. RenamePatternCount is stored
     ''' separately and does not resize the array.
     ''' </summary>
     Default Public Property RenamePattern(ByVal Index As Integer) As String

@@ -650,6 +650,56 @@ Public Class dlgRenameSetup
 
     End Sub
 
+    ''' <summary>
+    ''' リネームパターンにデータを書き込む処理
+    ''' </summary>
+    ''' <param name="strFileName"></param>
+    ''' <remarks></remarks>
+    Private Sub WriteRenamePattern(ByVal strFileName As String)
+        ' The reverse of LoadRenamePattern: each step keeps the values that SetRenameSample reads.
+        RenamePattern.Instance = New RenamePattern()
+        RenamePattern.Instance.RenameCategory = cbRenameCategory.SelectedIndex
+
+        For i As Integer = 0 To RenameProcessCount - 1
+            If cbRenameCategory.SelectedIndex = 0 Then
+                RenamePattern.Instance(i) = ucKind1(i).cbRenameKind.SelectedIndex
+                If ucKind1(i).cbRenameKind.SelectedIndex = 1 Then
+                    RenamePattern.Instance.RenameKindSubKind1(i) = ucKind1(i).udSubKind1.Value.ToString()
+                    RenamePattern.Instance.RenameKindSubKind2(i) = ucKind1(i).udSubKind2.Value.ToString()
+                ElseIf ucKind1(i).cbRenameKind.SelectedIndex >= 2 And ucKind1(i).cbRenameKind.SelectedIndex <= 4 Then
+                    RenamePattern.Instance.RenameKindSubKind1(i) = ucKind1(i).cbSubKind.SelectedIndex.ToString()
+                ElseIf ucKind1(i).cbRenameKind.SelectedIndex = 5 Then
+                    RenamePattern.Instance.RenameKindSubKind1(i) = ucKind1(i).txtSubKind.Text
+                End If
+
+            ElseIf cbRenameCategory.SelectedIndex = 1 Then
+                RenamePattern.Instance(i) = ucKind2(i).cbRenameKind.SelectedIndex
+                If ucKind2(i).cbRenameKind.SelectedIndex = 1 Then
+                    RenamePattern.Instance.RenameKindSubKind1(i) = ucKind2(i).cbSubKind1.SelectedIndex.ToString()
+                    RenamePattern.Instance.RenameKindSubKind2(i) = ucKind2(i).udSubKind1.Value.ToString()
+                    RenamePattern.Instance.RenameKindSubKind3(i) = ucKind2(i).txtSubKind2.Text
+                ElseIf ucKind2(i).cbRenameKind.SelectedIndex = 2 Then
+                    RenamePattern.Instance.RenameKindSubKind1(i) = ucKind2(i).cbSubKind1.SelectedIndex.ToString()
+                    RenamePattern.Instance.RenameKindSubKind2(i) = ucKind2(i).udSubKind1.Value.ToString()
+                    RenamePattern.Instance.RenameKindSubKind3(i) = ucKind2(i).udSubKind2.Value.ToString()
+                ElseIf ucKind2(i).cbRenameKind.SelectedIndex = 3 Then
+                    RenamePattern.Instance.RenameKindSubKind1(i) = ucKind2(i).txtSubKind1.Text
+                    RenamePattern.Instance.RenameKindSubKind2(i) = ucKind2(i).txtSubKind2.Text
+                ElseIf ucKind2(i).cbRenameKind.SelectedIndex = 4 Then
+                    RenamePattern.Instance.RenameKindSubKind1(i) = ucKind2(i).cbSubKind2.SelectedIndex.ToString()
+                End If
+
+            ElseIf cbRenameCategory.SelectedIndex = 2 Then
+                ' A step is kept by the saved pattern's name, and an unused step by "".
+                RenamePattern.Instance(i) = ucKind3(i).cbRenameKind.SelectedIndex
+                RenamePattern.Instance.RenameKindSubKind1(i) = ""
+                If ucKind3(i).cbRenameKind.SelectedIndex > 0 Then RenamePattern.Instance.RenameKindSubKind1(i) = ucKind3(i).cbRenameKind.Text
+            End If
+        Next
+
+        RenamePattern.SaveToBinaryFile(strFileName)
+    End Sub
+
 #End Region
 
 #Region "SetContextMenuStrip"

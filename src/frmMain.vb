@@ -49,6 +49,82 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' Sets up the data folder, the settings, the tree with one root node per logical drive, the file
+    ''' list and the pattern menu.
+    ''' </summary>
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        '=====================================================================
+        ' 機能      : フォームロード時の処理
+        '
+        ' 返り値    : なし
+        '
+        ' 機能説明  : データフォルダと設定を読み込み、画面を初期設定する
+        '
+        ' 備考      :
+        '=====================================================================
+        Dim shiDrive As ShellItem
+        Dim nodDrive As TreeNode
+
+        ' データフォルダ（リネームパターンとログのフォルダも作成）
+        strDataPath = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), My.Application.Info.ProductName)
+        System.IO.Directory.CreateDirectory(System.IO.Path.Combine(strDataPath, "RenamePattern"))
+        System.IO.Directory.CreateDirectory(System.IO.Path.Combine(strDataPath, "Log"))
+
+        ' 設定読込
+        If System.IO.File.Exists(Settings.GetSettingPath()) Then
+            Settings.LoadFromBinaryFile()
+        End If
+        Me.WindowState = Settings.Instance.WindowState
+        scView1.SplitterDistance = Settings.Instance.SplitterDistance
+
+        SettvFolder()
+        SetlvFile()
+        SetcmsRenamePattern()
+
+        AddHandler scView1.SplitterMoved, AddressOf scView_SplitterMoved
+        AddHandler scView2.SplitterMoved, AddressOf scView_SplitterMoved
+
+        ' ドライブのノード作成（子ノード"PH"はtvFolder_BeforeExpandで置き換える）
+        For Each strDrive As String In System.IO.Directory.GetLogicalDrives()
+            shiDrive = New ShellItem(strDrive)
+            nodDrive = New TreeNode(shiDrive.DisplayName)
+            nodDrive.Tag = shiDrive
+            nodDrive.Nodes.Add("PH")
+            tvFolder.Nodes.Add(nodDrive)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the window state, the splitter position and the pattern names in the menu's order.
+    ''' </summary>
+    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+        '=====================================================================
+        ' 機能      : フォームクローズ時の処理
+        '
+        ' 返り値    : なし
+        '
+        ' 機能説明  : 設定を保存する
+        '
+        ' 備考      :
+        '=====================================================================
+        Dim i As Integer
+
+        Settings.Instance.WindowState = Me.WindowState
+        Settings.Instance.SplitterDistance = scView1.SplitterDistance
+
+        ' メニューの最後の2項目はセパレータとリネーム設定
+        For i = 0 To Settings.Instance.RenamePatternCount - 1
+            If i < cmsRenamePattern.Items.Count - 2 Then
+                Settings.Instance(i) = cmsRenamePattern.Items(i).Text
+            Else
+                Settings.Instance(i) = ""
+            End If
+        Next
+
+        Settings.SaveToBinaryFile()
+    End Sub
+
+    ''' <summary>
     ''' Runs once after the form first appears. When KeyCheck("U") fails, the key dialog is shown,
     ''' and cancelling it closes the main form.
     ''' </summary>

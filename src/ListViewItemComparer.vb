@@ -1,0 +1,83 @@
+''' <summary>
+''' Sorts the file list by one column. Setting the same column again reverses the order, and a new
+''' column starts ascending. Order None, set by Up and Down, leaves the rows where they are.
+''' </summary>
+Public Class ListViewItemComparer
+    Implements IComparer
+
+    Public Enum ComparerMode
+        [String]
+        [Integer]
+        DateTime
+    End Enum
+
+    Private _Column As Integer = 0
+    Private _Order As SortOrder = SortOrder.Ascending
+    Private _SortMode As ComparerMode = ComparerMode.String
+
+    Public Property Column() As Integer
+        Get
+            Return _Column
+        End Get
+        Set(ByVal Value As Integer)
+            If _Column = Value AndAlso _Order = SortOrder.Ascending Then
+                _Order = SortOrder.Descending
+            Else
+                _Order = SortOrder.Ascending
+            End If
+            _Column = Value
+        End Set
+    End Property
+
+    Public Property Order() As SortOrder
+        Get
+            Return _Order
+        End Get
+        Set(ByVal Value As SortOrder)
+            _Order = Value
+        End Set
+    End Property
+
+    Public Property SortMode() As ComparerMode
+        Get
+            Return _SortMode
+        End Get
+        Set(ByVal Value As ComparerMode)
+            _SortMode = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Integer compares the number in "1,234 KB" and DateTime compares dates. Blank cells come
+    ''' first.
+    ''' </summary>
+    Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+        Dim strX As String = CType(x, ListViewItem).SubItems(_Column).Text
+        Dim strY As String = CType(y, ListViewItem).SubItems(_Column).Text
+        Dim intResult As Integer
+
+        If _Order = SortOrder.None Then
+            Return 0
+        End If
+
+        If strX = "" OrElse strY = "" Then
+            intResult = (strY = "").CompareTo(strX = "")
+        ElseIf _SortMode = ComparerMode.Integer Then
+            intResult = GetNumber(strX).CompareTo(GetNumber(strY))
+        ElseIf _SortMode = ComparerMode.DateTime Then
+            intResult = Date.Compare(CDate(strX), CDate(strY))
+        Else
+            intResult = String.Compare(strX, strY)
+        End If
+
+        If _Order = SortOrder.Descending Then
+            intResult = -intResult
+        End If
+        Return intResult
+    End Function
+
+    Private Shared Function GetNumber(ByVal strValue As String) As Long
+        Return Long.Parse(strValue.Split(" "c)(0), Globalization.NumberStyles.AllowThousands)
+    End Function
+
+End Class
