@@ -51,7 +51,7 @@ Module MainModule
         Try
             ' Opens the help page with the default handler. A Win32Exception, e.g. when no handler
             ' exists, is shown instead of ending the program.
-            System.Diagnostics.Process.Start(Settings.Instance.URL & "windows/" & Settings.Instance.SoftwareString & "/Help/Help.html")
+            Process.Start(Settings.Instance.URL & "windows/" & Settings.Instance.SoftwareString & "/Help/Help.html")
         Catch ex As System.ComponentModel.Win32Exception When ex.ErrorCode = -2147467259
             MessageBox.Show(ex.Message)
         Catch ex As System.ComponentModel.Win32Exception
