@@ -224,7 +224,7 @@ Public Class dlgRenameSetup
         If lbRenamePattern.SelectedIndex = -1 Then
             MessageBox.Show("削除するリネームパターンを選択してください。", "削除", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
-            If MessageBox.Show(lbRenamePattern.Text.Substring(3) & " を削除します。", "削除", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Cancel Then Return
+            If MessageBox.Show(lbRenamePattern.Text & " を削除します。", "削除", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Cancel Then Return
             ' The file is deleted before the list entry, so a failed delete leaves the list
             ' intact.
             My.Computer.FileSystem.DeleteFile(RenamePattern.GetRenamePatternPath(lbRenamePattern.Text & ".dat"))
@@ -631,7 +631,7 @@ Public Class dlgRenameSetup
                     ucKind2(i).txtSubKind1.Text = RenamePattern.Instance.RenameKindSubKind1(i)
                     ucKind2(i).txtSubKind2.Text = RenamePattern.Instance.RenameKindSubKind2(i)
                 ElseIf ucKind2(i).cbRenameKind.SelectedIndex = 4 Then
-                    ucKind2(i).cbSubKind1.SelectedIndex = Convert.ToInt32(RenamePattern.Instance.RenameKindSubKind1(i))
+                    ucKind2(i).cbSubKind2.SelectedIndex = Convert.ToInt32(RenamePattern.Instance.RenameKindSubKind1(i))
                 End If
             Next
             pnlCategory2.Visible = True
@@ -712,13 +712,13 @@ Public Class dlgRenameSetup
         ' Only a selected rule can be moved to the top of the menu.
         If lbRenamePattern.SelectedIndex = -1 Then Exit Sub
 
-        ' The last two menu items are never scanned or moved. If the menu has only those two,
-        ' nothing is added.
-        For i As Integer = 0 To cmsRenamepattern.Items.Count - 3
+        ' The last two menu items are never moved. If the menu has only those two, the pattern
+        ' becomes its first item.
+        For i As Integer = 0 To Math.Max(cmsRenamepattern.Items.Count - 3, 0)
             ' The loop stops at an existing entry with the same name or at the last recent slot.
             ' For [A, B, C, x, y], choosing B removes B at index 1 and inserts it at 0, giving [B,
             ' A, C, x, y].
-            If (i = cmsRenamepattern.Items.Count - 3 Or cmsRenamepattern.Items(i).Text = lbRenamePattern.Text) Then
+            If (i >= cmsRenamepattern.Items.Count - 3 Or cmsRenamepattern.Items(i).Text = lbRenamePattern.Text) Then
                 Dim tsmi As New ToolStripMenuItem(lbRenamePattern.Text)
                 tsmi.Checked = True
                 ' An old item is removed only for a same-name match or when the list is full at
