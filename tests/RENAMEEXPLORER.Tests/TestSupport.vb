@@ -59,6 +59,7 @@ Friend Module TestSupport
     Friend Function SelectFolder(ByVal f As frmMain, ByVal strPath As String) As TreeNode
         Dim node As TreeNode = f.tvFolder.Nodes(0)
         Do While CType(node.Tag, ShellItem).Path <> strPath
+            node.Collapse()
             node.Expand()
             node = node.Nodes.Cast(Of TreeNode)().First(Function(n) strPath = CType(n.Tag, ShellItem).Path OrElse strPath.StartsWith(CType(n.Tag, ShellItem).Path & "/"))
         Loop
@@ -158,6 +159,29 @@ Friend Module TestSupport
         End Try
         If failure IsNot Nothing Then Throw failure
         Return seen
+    End Function
+
+    Friend Sub ClickCheckCell(ByVal f As TestMain, ByVal row As Integer)
+        Dim cell As Rectangle = f.FileList.Items(row).SubItems(1).Bounds
+        Raise(f.FileList, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0))
+    End Sub
+
+    Friend Sub ChoosePattern(ByVal f As TestMain, ByVal strName As String)
+        Dim item = f.cmsRenamePattern.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = strName)
+        Raise(f.cmsRenamePattern, "OnItemClicked", New ToolStripItemClickedEventArgs(item))
+    End Sub
+
+    ''' <summary>
+    ''' An answer for dlgSelectProcess: picks choice 1 to 4, and "apply to all" when asked.
+    ''' </summary>
+    Friend Function Choose(ByVal choice As Integer, Optional ByVal applyAll As Boolean = False) As Action(Of Form)
+        Return Sub(d)
+                   Dim dlg = CType(d, dlgSelectProcess)
+                   Assert.NotNull(dlg.pbFileIcon.Image)
+                   CType(dlg.Controls("rbSelectProcess" & choice), RadioButton).Checked = True
+                   dlg.chkApplyAll.Checked = applyAll
+                   dlg.btnOK.PerformClick()
+               End Sub
     End Function
 
     ''' <summary>

@@ -1,0 +1,82 @@
+Public Class RenameTests
+
+    Private Shared Function Files(ByVal strDir As String) As String()
+        Return Directory.GetFiles(strDir).Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s, StringComparer.Ordinal).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ChoosingAPatternShowsTheNewNamesAndMarksDuplicatesAndBlanks()
+        Dim f = NewMain(setup:=Sub()
+                                   SavePattern("Name", 0, {"6"}, {"5", "_x"})
+                                   SavePattern("Same", 0, {"5", "same"})
+                                   SavePattern("Blank", 1, {"2", "0", "1", "99"})
+                                   Settings.Instance(0) = "Name"
+                                   Settings.Instance(1) = "Same"
+                                   Settings.Instance(2) = "Blank"
+                                   Settings.Instance.ChangeExtensionIndex = 1
+                               End Sub)
+        SelectFolder(f, NewFolder("a.txt", "b.txt", "c.jpg"))
+        Assert.Equal({"a_x.TXT", "b_x.TXT", "c_x.JPG"}, Names(f.FileList, 2))
+        ClickCheckCell(f, 2)
+
+        ChoosePattern(f, "Same")
+        Assert.Equal({"same.TXT", "same.TXT", ""}, Names(f.FileList, 2))
+        Assert.Equal({Color.Red, Color.Red}, {f.FileList.Items(0).SubItems(2).ForeColor, f.FileList.Items(1).SubItems(2).ForeColor})
+        Assert.Equal("Same", f.cmsRenamePattern.Items(0).Text)
+        Assert.True(CType(f.cmsRenamePattern.Items(0), ToolStripMenuItem).Checked)
+
+        ChoosePattern(f, "Name")
+        Assert.Equal(Color.Black, f.FileList.Items(0).SubItems(2).ForeColor)
+        ChoosePattern(f, "Blank")
+        Assert.Equal({".TXT", ".TXT", ""}, Names(f.FileList, 2))
+        Assert.Equal(Color.Red, f.FileList.Items(0).SubItems(2).ForeColor)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RenameMovesTheCheckedFilesAndSubfoldersAsksOnAClashAndLogs()
+        Dim f = NewMain(setup:=Sub()
+                                   SavePattern("X", 1, {"1", "0", "1", "x_"})
+                                   Settings.Instance(0) = "X"
+                                   Settings.Instance.RenameSubFolderIndex = 1
+                               End Sub)
+        Dim strDir = NewFolder("a.txt", "b.txt", "x_a.txt")
+        Directory.CreateDirectory(Path.Combine(strDir, "sub"))
+        File.WriteAllText(Path.Combine(strDir, "sub", "c.txt"), "c")
+        SelectFolder(f, strDir)
+        ClickCheckCell(f, 2)
+
+        Dim seen = WithDialogs(Sub() f.tsmiRename.PerformClick(), Reply(DialogResult.OK), Choose(2), Reply(DialogResult.OK))
+        Assert.StartsWith("以下のフォルダのファイルをリネームします。", seen(0))
+        Assert.Contains("計 2 フォルダ", seen(0))
+        Assert.Equal({"選択", "3 ファイルのリネームに成功しました。"}, seen.Skip(1))
+        Assert.Equal({"x_a.txt", "x_b.txt", "コピー ～ x_a.txt"}, Files(strDir))
+        Assert.Equal({"x_c.txt"}, Files(Path.Combine(strDir, "sub")))
+        Assert.Equal({"x_a.txt", "x_b.txt", "コピー ～ x_a.txt"}, Names(f.FileList).OrderBy(Function(s) s, StringComparer.Ordinal))
+
+        Dim strLogs = Directory.GetFiles(Path.Combine(strDataPath, "Log"), "*R.dat")
+        Assert.Matches("^\d{14}R\.dat$", Path.GetFileName(strLogs.Single()))
+        Assert.Equal({strDir & vbTab & "a.txt" & vbTab & "コピー ～ x_a.txt", strDir & vbTab & "b.txt" & vbTab & "x_b.txt", Path.Combine(strDir, "sub") & vbTab & "c.txt" & vbTab & "x_c.txt"}, File.ReadAllLines(strLogs.Single()))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UpAndDownMoveTheFocusedFileAndTheNumbersFollow()
+        Dim f = NewMain(setup:=Sub()
+                                   SavePattern("連番", 0, {"1", "1", "1"})
+                                   Settings.Instance(0) = "連番"
+                               End Sub)
+        SelectFolder(f, NewFolder("a.txt", "b.txt", "c.txt"))
+        f.FileList.Items(2).Focused = True
+        f.tsmiUp.PerformClick()
+        Assert.Equal({"a.txt", "c.txt", "b.txt"}, Names(f.FileList))
+        Assert.Equal({"1.txt", "2.txt", "3.txt"}, Names(f.FileList, 2))
+        f.tsmiUp.PerformClick()
+        f.tsmiUp.PerformClick()
+        Assert.Equal({"c.txt", "a.txt", "b.txt"}, Names(f.FileList))
+        f.tsmiDown.PerformClick()
+        Assert.Equal({"a.txt", "c.txt", "b.txt"}, Names(f.FileList))
+        f.Close()
+    End Sub
+
+End Class
