@@ -4,6 +4,9 @@
  * libuser32.so in the program's folder; the .vbproj builds both from this file.
  * SHGFI_ICON gives a blank 16x16 icon (under Mono an HICON is a libgdiplus bitmap);
  * SHGFI_TYPENAME gives "<EXTENSION> ファイル" from the path. DestroyIcon frees nothing.
+ * Mono hands a Declare's ByVal String back to the caller from the first n bytes of the buffer, n
+ * being the string's length in UTF-16 units, which cuts a non-ASCII name inside a character; so
+ * once read, the path is rewritten in place with one ASCII byte per unit ('_' for non-ASCII).
  */
 #include <ctype.h>
 #include <dlfcn.h>
@@ -35,7 +38,24 @@ static void *BlankIcon(void)
     return icon;
 }
 
-void *SHGetFileInfo(const char *pszPath, int dwFileAttributes, SHFILEINFO *psfi, int cbFileInfo, int uFlags)
+static void KeepPathReadable(char *path)
+{
+    unsigned char *src = (unsigned char *)path, *dst = (unsigned char *)path;
+
+    while (*src != '\0') {
+        if (*src < 0x80) {
+            *dst++ = *src++;
+            continue;
+        }
+        *dst++ = '_';
+        if (*src >= 0xF0) *dst++ = '_';
+        src++;
+        while ((*src & 0xC0) == 0x80) src++;
+    }
+    *dst = '\0';
+}
+
+void *SHGetFileInfo(char *pszPath, int dwFileAttributes, SHFILEINFO *psfi, int cbFileInfo, int uFlags)
 {
     const char *name = strrchr(pszPath, '/');
     const char *ext = strrchr(name ? name : pszPath, '.');
@@ -50,6 +70,7 @@ void *SHGetFileInfo(const char *pszPath, int dwFileAttributes, SHFILEINFO *psfi,
         upper[i] = '\0';
         snprintf(psfi->szTypeName, sizeof(psfi->szTypeName), "%s%sファイル", upper, upper[0] ? " " : "");
     }
+    KeepPathReadable(pszPath);
     return (void *)1;
 }
 

@@ -69,14 +69,16 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Runs act while the desktop's opener (xdg-open, which hands to $BROWSER where no desktop is set
-    ''' up) writes what it is given to strRecord, and waits for it.
+    ''' Runs act with a desktop opener (xdg-open) on the PATH that writes what it is given to
+    ''' strRecord, and waits for it.
     ''' </summary>
     Friend Sub OpenWithRecorder(ByVal strRecord As String, ByVal act As Action)
-        Dim strScript As String = strRecord & ".sh"
-        File.WriteAllText(strScript, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & strRecord & """" & vbLf)
-        Diagnostics.Process.Start("chmod", "+x " & strScript).WaitForExit()
-        Environment.SetEnvironmentVariable("BROWSER", strScript)
+        Dim strBin As String = strRecord & ".bin"
+        Directory.CreateDirectory(strBin)
+        File.WriteAllText(Path.Combine(strBin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & strRecord & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & Path.Combine(strBin, "xdg-open")).WaitForExit()
+        Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", strBin & ":" & strPath)
         Try
             act()
             For i As Integer = 1 To 100
@@ -84,7 +86,7 @@ Friend Module TestSupport
                 Threading.Thread.Sleep(100)
             Next
         Finally
-            Environment.SetEnvironmentVariable("BROWSER", Nothing)
+            Environment.SetEnvironmentVariable("PATH", strPath)
         End Try
     End Sub
 
