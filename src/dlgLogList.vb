@@ -59,8 +59,8 @@ Public Class dlgLogList
         ' The name is a 14-digit local timestamp followed by "L.dat".
         Dim strFileName As String = Now.ToString("yyyyMMddHHmmss") + "L.dat"
         SaveLogFile(strFileName)
-        ' A sorted ListBox inserts new items in ascending position. The list is flipped to
-        ' ascending, the new log is added in place, then flipped back so it stays newest first.
+        ' The list is flipped to ascending, the new log, the newest, is added at the end, then
+        ' flipped back so it stays newest first.
         ArrayList.Adapter(lbLogFile.Items).Reverse()
         lbLogFile.Items.Add(GetTextFromFileName(strFileName))
         ArrayList.Adapter(lbLogFile.Items).Reverse()
@@ -143,8 +143,9 @@ Public Class dlgLogList
             rect.Width = dgvLog.RowHeadersWidth
             rect.Height = e.RowBounds.Height
             rect.Inflate(-2, -2)
-            ' Draws the 1-based row number, so row index 0 shows "1".
-            TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), e.InheritedRowStyle.Font, rect, e.InheritedRowStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
+            ' Draws the 1-based row number, so row index 0 shows "1". Mono leaves the inherited font
+            ' unset, so the grid's own font stands in.
+            TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), If(e.InheritedRowStyle.Font, dgvLog.Font), rect, e.InheritedRowStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
         End If
     End Sub
 
@@ -154,12 +155,12 @@ Public Class dlgLogList
         ' Logs are read from Personal\ProductName\Log. GetFiles throws if that folder does not
         ' exist.
         Dim strLogFile() As String = System.IO.Directory.GetFiles(System.IO.Path.Combine(LogPath, "Log"))
+        ' Sorting is ascending. The reverse shows the list in descending order.
+        Array.Sort(strLogFile)
 
         For Each str As String In strLogFile
             lbLogFile.Items.Add(GetTextFromFileName(System.IO.Path.GetFileNameWithoutExtension(str)))
         Next
-        ' Sorting is ascending. The reverse shows the list in descending order.
-        lbLogFile.Sorted = True
         ArrayList.Adapter(lbLogFile.Items).Reverse()
     End Sub
 

@@ -147,7 +147,7 @@ Friend Module TestSupport
                                                      Try
                                                          answer(f)
                                                      Catch ex As Exception
-                                                         failure = ex
+                                                         failure = New Exception("Answer to '" & TextOf(f) & "': " & ex.Message, ex)
                                                          f.Close()
                                                      End Try
                                                  End Sub)
