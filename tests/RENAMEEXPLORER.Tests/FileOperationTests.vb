@@ -124,9 +124,16 @@ Public Class FileOperationTests
                           Raise(f.cmsFolder, "OnOpening", New CancelEventArgs())
                       End Sub
 
-        WithDialogs(Sub() SelectFolder(f, Path.GetDirectoryName(strRoot)))
+        Dim strDesktop = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+        Directory.CreateDirectory(Path.Combine(strDesktop, "inner"))
+        For Each strProtected In {Path.GetDirectoryName(strRoot), strDesktop, Path.GetDirectoryName(Path.GetDirectoryName(strRoot))}
+            WithDialogs(Sub() SelectFolder(f, strProtected))
+            opening()
+            Assert.False(f.cmsiFolderDelete.Enabled, strProtected)
+        Next
+        WithDialogs(Sub() SelectFolder(f, Path.Combine(strDesktop, "inner")))
         opening()
-        Assert.False(f.cmsiFolderDelete.Enabled)
+        Assert.True(f.cmsiFolderDelete.Enabled)
         WithDialogs(Sub() f.tvFolder.SelectedNode = f.tvFolder.Nodes(0))
         opening()
         Assert.False(f.cmsiFolderChangeName.Enabled)
