@@ -324,8 +324,8 @@ Public Class Settings
 
     ''' <summary>
     ''' Default indexed property over the pattern array. The default array has twenty entries, the
-    ''' most patterns dlgOption allows, and a loaded file brings its own array length. RenamePatternCount is stored
-    ''' separately and does not resize the array.
+    ''' most patterns dlgOption allows, and a loaded file brings its own array length.
+    ''' RenamePatternCount is stored separately and does not resize the array.
     ''' </summary>
     Default Public Property RenamePattern(ByVal Index As Integer) As String
         Get

@@ -639,11 +639,13 @@ Public Class dlgRenameSetup
         ElseIf cbRenameCategory.SelectedIndex = 2 Then
             pnlCategory3.Visible = False
             For i As Integer = 0 To ucKind3.Length - 1
-                ' A step is chosen by the saved rule name, not by an index.
-                ucKind3(i).cbRenameKind.Text = RenamePattern.Instance.RenameKindSubKind1(i)
-                ' Reloading after each step means the next iteration reads this file's values,
-                ' whatever the preview fired by the Text change left in RenamePattern.Instance.
+                ' Reloading before each step means this iteration reads this file's values, whatever
+                ' the preview fired by the category or the last step change left in
+                ' RenamePattern.Instance.
                 RenamePattern.LoadFromBinaryFile(strFileName)
+                ' A step is chosen by the saved rule name, not by an index. An unused step ("") shows
+                ' none.
+                ucKind3(i).cbRenameKind.SelectedIndex = Math.Max(ucKind3(i).cbRenameKind.FindStringExact(RenamePattern.Instance.RenameKindSubKind1(i)), 0)
             Next
             pnlCategory3.Visible = True
         End If

@@ -71,6 +71,7 @@ Public Class RenameSetupTests
                 Assert.Equal({"A", "3", "7"}, {s1(0).txtSubKind.Text, s1(1).udSubKind1.Value.ToString(), s1(1).udSubKind2.Value.ToString()})
                 s1(0).txtSubKind.Text = "B"
                 dlg.btnPatternSave.PerformClick()
+                Steps3(dlg)(2).cbRenameKind.Text = "AB"
                 dlg.lbRenamePattern.Text = "Chain"
                 Assert.Equal({"AB", "Conv", "（なし）"}, Steps3(dlg).Take(3).Select(Function(u) u.cbRenameKind.Text))
                 dlg.btnPatternDelete.PerformClick()
