@@ -14,6 +14,9 @@ Public Class ListViewItemComparer
     Private _Column As Integer = 0
     Private _Order As SortOrder = SortOrder.Ascending
     Private _SortMode As ComparerMode = ComparerMode.String
+    ' The row order that Order None keeps: taken from the list when a sort meets a row it lacks,
+    ' before the sort has moved any row.
+    Private _Positions As Dictionary(Of Object, Integer)
 
     Public Property Column() As Integer
         Get
@@ -35,6 +38,7 @@ Public Class ListViewItemComparer
         End Get
         Set(ByVal Value As SortOrder)
             _Order = Value
+            _Positions = Nothing
         End Set
     End Property
 
@@ -57,7 +61,13 @@ Public Class ListViewItemComparer
         Dim intResult As Integer
 
         If _Order = SortOrder.None Then
-            Return 0
+            If _Positions Is Nothing OrElse Not (_Positions.ContainsKey(x) AndAlso _Positions.ContainsKey(y)) Then
+                _Positions = New Dictionary(Of Object, Integer)
+                For Each item As ListViewItem In CType(x, ListViewItem).ListView.Items
+                    _Positions(item) = _Positions.Count
+                Next
+            End If
+            Return _Positions(x).CompareTo(_Positions(y))
         End If
 
         If strX = "" OrElse strY = "" Then

@@ -66,16 +66,18 @@ Public Class RenameTests
                                    SavePattern("連番", 0, {"1", "1", "1"})
                                    Settings.Instance(0) = "連番"
                                End Sub)
-        SelectFolder(f, NewFolder("a.txt", "b.txt", "c.txt"))
-        f.FileList.Items(2).Focused = True
-        f.tsmiUp.PerformClick()
-        Assert.Equal({"a.txt", "c.txt", "b.txt"}, Names(f.FileList))
-        Assert.Equal({"1.txt", "2.txt", "3.txt"}, Names(f.FileList, 2))
+        Dim strNames = Enumerable.Range(1, 20).Select(Function(i) "f" & i.ToString("00") & ".txt").ToList()
+        SelectFolder(f, NewFolder(strNames.ToArray()))
+        f.FileList.Items(17).Focused = True
         f.tsmiUp.PerformClick()
         f.tsmiUp.PerformClick()
-        Assert.Equal({"c.txt", "a.txt", "b.txt"}, Names(f.FileList))
+        strNames.RemoveAt(17)
+        strNames.Insert(15, "f18.txt")
+        Assert.Equal(strNames, Names(f.FileList))
+        Assert.Equal("16.txt", f.FileList.Items(15).SubItems(2).Text)
         f.tsmiDown.PerformClick()
-        Assert.Equal({"a.txt", "c.txt", "b.txt"}, Names(f.FileList))
+        Assert.Equal("f18.txt", f.FileList.Items(16).Text)
+        Assert.Equal("17.txt", f.FileList.Items(16).SubItems(2).Text)
         f.Close()
     End Sub
 
