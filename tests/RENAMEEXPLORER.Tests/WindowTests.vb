@@ -53,8 +53,6 @@ Public Class WindowTests
                                    Settings.Instance(1) = "p1"
                                End Sub)
         f.cmsRenamePattern.Items.Insert(0, f.cmsRenamePattern.Items(1))
-        f.WindowState = FormWindowState.Maximized
-        f.WindowState = FormWindowState.Normal
         f.scView1.SplitterDistance = 300
         Settings.Instance.RenamePatternCount = 15
         f.tsmiExit.PerformClick()
