@@ -7,7 +7,7 @@ Public Class PropertiesDialog
     Inherits Form
 
     Private lblProperty As New Label
-    Private WithEvents btnOK As New Button
+    Private btnOK As New Button
 
     Public Sub New()
         Me.Text = "プロパティ"
