@@ -67,6 +67,13 @@ Public Class frmMain
 
         ' データフォルダ（リネームパターンとログのフォルダも作成）
         strDataPath = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), My.Application.Info.ProductName)
+        If System.IO.Directory.Exists(System.IO.Path.Combine(strDataPath, "RenamePattern")) = False Then
+            ' 初回起動時は標準のリネームパターンを配置する
+            System.IO.Directory.CreateDirectory(System.IO.Path.Combine(strDataPath, "RenamePattern"))
+            For Each strPattern As String In System.IO.Directory.GetFiles(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RenamePattern"), "*.dat")
+                System.IO.File.Copy(strPattern, RenamePattern.GetRenamePatternPath(System.IO.Path.GetFileName(strPattern)))
+            Next
+        End If
         System.IO.Directory.CreateDirectory(System.IO.Path.Combine(strDataPath, "RenamePattern"))
         System.IO.Directory.CreateDirectory(System.IO.Path.Combine(strDataPath, "Log"))
 
@@ -92,6 +99,11 @@ Public Class frmMain
             nodDrive.Nodes.Add("PH")
             tvFolder.Nodes.Add(nodDrive)
         Next
+        ' 最初のドライブを選択する（Windowsではフォーカス取得時に選択される）
+        tvFolder.SelectedNode = tvFolder.Nodes(0)
+
+        ' 拡張子フィルタの幅を保つ（Monoは空のテキストボックスを幅0で配置する）
+        tstxtFilter.TextBox.MinimumSize = New Size(tstxtFilter.Width, 0)
     End Sub
 
     ''' <summary>
@@ -183,6 +195,7 @@ Public Class frmMain
             If Not pbImage.Image Is Nothing Then
                 ' 表示中のファイルを削除する処理の場合、一度表示しているイメージを解放しないとエラーになる
                 pbImage.Image.Dispose()
+                pbImage.Image = Nothing
             End If
 
             dlgFolderClassification = New dlgFolderClassification(CType(tvFolder.SelectedNode.Tag, ShellItem).Path)
@@ -267,6 +280,7 @@ Public Class frmMain
         If Not pbImage.Image Is Nothing Then
             ' 表示中のファイルを削除する処理の場合、一度表示しているイメージを解放しないとエラーになる
             pbImage.Image.Dispose()
+            pbImage.Image = Nothing
         End If
 
         '=====================================
@@ -490,6 +504,7 @@ Public Class frmMain
         If Not pbImage.Image Is Nothing Then
             ' 表示中のファイルを削除する処理の場合、一度表示しているイメージを解放しないとエラーになる
             pbImage.Image.Dispose()
+            pbImage.Image = Nothing
         End If
 
         '=====================================================================
@@ -943,6 +958,7 @@ Public Class frmMain
         '=====================================================================
         Dim nodCurrentNode As TreeNode
         Dim nodParentNode As TreeNode
+        Dim intIndex As Integer
 
         nodCurrentNode = tvFolder.SelectedNode
         If nodCurrentNode Is Nothing Then
@@ -955,14 +971,16 @@ Public Class frmMain
             nodParentNode = nodCurrentNode.Parent
         End If
 
+        ' The index is kept before the children are rebuilt: a removed node reports 0 under Mono.
+        intIndex = nodCurrentNode.Index
         nodParentNode.Collapse(True)
         nodParentNode.Expand()
 
         ' Collapsing moves the selection to the collapsed node, so the same child is reselected by
         ' its old index in the rebuilt children. A third child, at index 2, is reselected only if
         ' at least three children exist. Reselection goes by position, not by name.
-        If nodCurrentNode IsNot nodParentNode AndAlso tvFolder.SelectedNode.Nodes.Count > nodCurrentNode.Index Then
-            tvFolder.SelectedNode = tvFolder.SelectedNode.Nodes(nodCurrentNode.Index)
+        If nodCurrentNode IsNot nodParentNode AndAlso tvFolder.SelectedNode.Nodes.Count > intIndex Then
+            tvFolder.SelectedNode = tvFolder.SelectedNode.Nodes(intIndex)
         End If
     End Sub
 
@@ -1234,6 +1252,7 @@ Public Class frmMain
         If Not pbImage.Image Is Nothing Then
             ' 表示中のファイルを削除する処理の場合、一度表示しているイメージを解放しないとエラーになる
             pbImage.Image.Dispose()
+            pbImage.Image = Nothing
         End If
 
         For Each item In lvFile.SelectedItems
@@ -1838,6 +1857,7 @@ Public Class frmMain
         If Not pbImage.Image Is Nothing Then
             ' The previous preview is disposed first so that its file is no longer locked.
             pbImage.Image.Dispose()
+            pbImage.Image = Nothing
         End If
 
         ' The label is hidden in advance and shown again by the Catch when loading fails.
@@ -1946,6 +1966,7 @@ Public Class frmMain
             If Not pbImage.Image Is Nothing Then
                 ' 表示中のファイルを削除する処理の場合、一度表示しているイメージを解放しないとエラーになる
                 pbImage.Image.Dispose()
+                pbImage.Image = Nothing
             End If
 
             strNewPath = System.IO.Path.Combine(IO.Path.GetDirectoryName(lviFile.Path), e.Label)
@@ -2215,6 +2236,7 @@ Public Class frmMain
         If pbImage.Image Is Nothing Then
         Else
             pbImage.Image.Dispose()
+            pbImage.Image = Nothing
         End If
 
         lvFile.Items.Clear()
@@ -2242,6 +2264,7 @@ Public Class frmMain
         '=====================================================================
         Try
             strFiles = System.IO.Directory.GetFiles(shiFolder.Path)
+            Array.Sort(strFiles, StringComparer.OrdinalIgnoreCase)
         Catch ex
             ' When the folder cannot be read, for example when access is denied, the list stays
             ' empty and the progress bar is not started.
@@ -2781,6 +2804,7 @@ Public Class frmMain
             ' フォルダ内の全てのファイルをチェックする
             '=====================================================================
             strFiles = System.IO.Directory.GetFiles(strPath)
+            Array.Sort(strFiles, StringComparer.OrdinalIgnoreCase)
 
             ' The progress bar maximum is twice the file count. The filter pass takes one step per
             ' file, skipped files are added in one step, and each remaining file takes one more.
@@ -2838,8 +2862,7 @@ Public Class frmMain
             strRenameNames = GetRenameFileName(strNewNames, strPath)
 
             ' In subfolders every file that passes the hidden-file and extension checks is
-            ' renamed. There are no per-file check flags here, and files follow the order GetFiles
-            ' returns.
+            ' renamed. There are no per-file check flags here, and files follow name order.
             For i = 0 To strRenameNames.Length - 1
                 ' ProgressBar操作
                 tspbInfo.Value = tspbInfo.Value + 1

@@ -20,6 +20,9 @@ Public Class BrowseTests
     <Fact>
     Public Sub FilterKeepsTheFilesWhoseExtensionHoldsTheText()
         Dim f = NewMain()
+        Assert.Equal(120, f.tstxtFilter.Bounds.Width)
+        Assert.Same(f.tvFolder.Nodes(0), f.tvFolder.SelectedNode)
+        WithDialogs(Sub() f.tstxtFilter.Text = "jp")
         Dim strDir = NewFolder("a.jpg", "b.JPEG", "c.txt")
         WithDialogs(Sub() SelectFolder(f, strDir))
         WithDialogs(Sub() f.tstxtFilter.Text = "jp")
@@ -81,6 +84,7 @@ Public Class BrowseTests
         f.FileList.Items(0).Focused = True
         f.FileList.Items(0).Selected = True
         Assert.True(f.lblImage.Visible)
+        Assert.Null(f.pbImage.Image)
         f.Close()
     End Sub
 

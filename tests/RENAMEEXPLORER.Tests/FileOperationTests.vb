@@ -116,6 +116,7 @@ Public Class FileOperationTests
     Public Sub FolderMenuReloadsRenamesDeletesAndShowsPropertiesButGuardsProtectedFolders()
         Dim f = NewMain()
         Dim strRoot = NewFolder()
+        Directory.CreateDirectory(Path.Combine(strRoot, "0"))
         Directory.CreateDirectory(Path.Combine(strRoot, "A", "inner"))
         Directory.CreateDirectory(Path.Combine(strRoot, "B"))
         Dim ok = Reply(DialogResult.OK)
@@ -145,7 +146,8 @@ Public Class FileOperationTests
         Assert.True(f.cmsiFolderDelete.Enabled AndAlso f.cmsiFolderChangeName.Enabled)
         Directory.CreateDirectory(Path.Combine(strRoot, "C"))
         f.cmsiFolderReload.PerformClick()
-        Assert.Equal({"A", "B", "C"}, f.tvFolder.SelectedNode.Parent.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+        Assert.Equal("A", f.tvFolder.SelectedNode.Text)
+        Assert.Equal({"0", "A", "B", "C"}, f.tvFolder.SelectedNode.Parent.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
 
         Dim seen = WithDialogs(Sub()
                                    node = f.tvFolder.SelectedNode

@@ -78,6 +78,30 @@ Public Class RenameTests
         f.tsmiDown.PerformClick()
         Assert.Equal("f18.txt", f.FileList.Items(16).Text)
         Assert.Equal("17.txt", f.FileList.Items(16).SubItems(2).Text)
+        SelectFolder(f, NewFolder("d.txt", "b.txt", "e.txt", "a.txt", "c.txt"))
+        Assert.Equal({"a.txt", "b.txt", "c.txt", "d.txt", "e.txt"}, Names(f.FileList))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ANewUserGetsTheShippedPatternsAndSubfoldersAreNumberedInNameOrder()
+        Dim f = NewMain(setup:=Sub()
+                                   Directory.Delete(RenamePattern.GetRenamePatternPath(""))
+                                   Settings.Instance.RenameSubFolderIndex = 1
+                               End Sub)
+        Assert.Equal({"[フォルダ名]+ファイル名", "撮影日時+連番", "連番", "", "リネーム設定(&S)"}, f.cmsRenamePattern.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+        Dim strDir = NewFolder("a.txt")
+        Dim strSub = Path.Combine(strDir, "sub")
+        Directory.CreateDirectory(strSub)
+        For Each strName In {"s3", "s1", "s5", "s2", "s6", "s4"}
+            File.WriteAllText(Path.Combine(strSub, strName & ".txt"), strName)
+        Next
+        SelectFolder(f, strDir)
+        Assert.Equal({"[" & Path.GetFileName(strDir) & "]a.txt"}, Names(f.FileList, 2))
+
+        ChoosePattern(f, "連番")
+        WithDialogs(Sub() f.tsmiRename.PerformClick(), Reply(DialogResult.OK))
+        Assert.Equal({"s1", "s2", "s3", "s4", "s5", "s6"}, Enumerable.Range(1, 6).Select(Function(i) File.ReadAllText(Path.Combine(strSub, i & ".txt"))))
         f.Close()
     End Sub
 

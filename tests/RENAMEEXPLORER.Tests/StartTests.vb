@@ -2,7 +2,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub KeyDialogRefusesEmptyAndWrongKeysAndCancelClosesTheProgram()
-        NewMain().Close()
+        NewMain(setup:=Sub() Directory.Delete(RenamePattern.GetRenamePatternPath(""))).Close()
         Dim f As New frmMain()
         Dim seen = WithDialogs(Sub() Application.Run(f),
             Sub(d)

@@ -22,7 +22,8 @@ Friend Module TestSupport
 
     ''' <summary>
     ''' A new main window. Unless keepData, it starts from default settings with no saved patterns,
-    ''' logs or test folders; setup runs before the window loads.
+    ''' logs or test folders; setup runs before the window loads. A box that the first folder's
+    ''' listing shows at load is closed.
     ''' </summary>
     Friend Function NewMain(Optional ByVal keepData As Boolean = False, Optional ByVal setup As Action = Nothing) As TestMain
         If Not keepData Then
@@ -36,7 +37,7 @@ Friend Module TestSupport
         End If
         If setup IsNot Nothing Then setup()
         Dim f As New TestMain()
-        f.Show()
+        WithDialogs(Sub() f.Show())
         Return f
     End Function
 
