@@ -50,6 +50,7 @@ Public Class dlgLogList
         ' The clash dialog is disposed once, after every row is handled.
         If dlgSelect IsNot Nothing Then
             dlgSelect.Dispose()
+            dlgSelect = Nothing
         End If
 
         ' An empty strLog after the loop means nothing was recorded, so no log file or list entry
@@ -90,6 +91,7 @@ Public Class dlgLogList
 
         If dlgSelect IsNot Nothing Then
             dlgSelect.Dispose()
+            dlgSelect = Nothing
         End If
 
         If strLog = "" Then Exit Sub
@@ -267,7 +269,7 @@ Public Class dlgLogList
 
             Try
                 My.Computer.FileSystem.MoveFile(strNewFileName, strOldFileName, True)
-                AddLogString(Convert.ToString(Row.Cells("SharePathColumn").Value), Convert.ToString(Row.Cells("NewPathColumn").Value), Convert.ToString(Row.Cells("OldPathColumn").Value))
+                AddLogString(Convert.ToString(Row.Cells("SharePathColumn").Value), Convert.ToString(Row.Cells("NewPathColumn").Value), System.IO.Path.GetFileName(strOldFileName))
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try

@@ -195,13 +195,16 @@ Public Class dlgRenameSetup
                 ' OK. An existing name plus Cancel writes nothing.
                 If (lbRenamePattern.Items.Contains(inputdlg.txtInput.Text) AndAlso MessageBox.Show(inputdlg.txtInput.Text & " は既に存在します。上書きしますか？", "リネームパターン", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) <> Windows.Forms.DialogResult.OK) = False Then
                     WriteRenamePattern(inputdlg.txtInput.Text & ".dat")
-                    lbRenamePattern.Items.Add(inputdlg.txtInput.Text)
+                    ' An overwritten name is already listed.
+                    If lbRenamePattern.Items.Contains(inputdlg.txtInput.Text) = False Then
+                        lbRenamePattern.Items.Add(inputdlg.txtInput.Text)
 
-                    ' Each saved rule becomes a choice in every multi-step combo, so rules can be
-                    ' chained.
-                    For Each uc In ucKind3
-                        uc.cbRenameKind.Items.Add(inputdlg.txtInput.Text)
-                    Next
+                        ' Each saved rule becomes a choice in every multi-step combo, so rules can be
+                        ' chained.
+                        For Each uc In ucKind3
+                            uc.cbRenameKind.Items.Add(inputdlg.txtInput.Text)
+                        Next
+                    End If
                     ' Selecting the new entry fires SelectedIndexChanged, which reloads the rule
                     ' from the file just written.
                     lbRenamePattern.Text = inputdlg.txtInput.Text
@@ -249,6 +252,8 @@ Public Class dlgRenameSetup
         If lbRenamePattern.Items.Count >= 100 Then
             MessageBox.Show("リネームパターンの作成上限は100です。リネームパターンを削除し、再度実行してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
+            ' With no entry selected, setting -1 raises no change, so the steps are cleared here.
+            If lbRenamePattern.SelectedIndex = -1 Then lbRenamePattern_SelectedIndexChanged(lbRenamePattern, EventArgs.Empty)
             lbRenamePattern.SelectedIndex = -1
         End If
     End Sub

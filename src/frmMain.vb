@@ -2540,6 +2540,7 @@ Public Class frmMain
 
             ' リネーム対象外は無視
             If strSrcFile(i) = "" Then
+                lvFile.Items(i).SubItems.Item(2).ForeColor = Color.Black
                 Continue For
             End If
 

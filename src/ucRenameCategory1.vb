@@ -99,8 +99,8 @@ Public Class ucRenameCategory1
         ' cbSubKind, txtSubKind and the counter controls sit on the same spot, so at most one
         ' group may be visible. For file name and folder name (6, 7) all stay hidden.
         Me.udSubKind1.Visible = CType(Me.cbRenameKind.SelectedIndex = 1, Boolean)
-        Me.lblSubKind2.Visible = Me.lblSubKind1.Visible
-        Me.udSubKind2.Visible = Me.udSubKind1.Visible
+        Me.lblSubKind2.Visible = CType(Me.cbRenameKind.SelectedIndex = 1, Boolean)
+        Me.udSubKind2.Visible = CType(Me.cbRenameKind.SelectedIndex = 1, Boolean)
         Me.cbSubKind.Visible = CType(Me.cbRenameKind.SelectedIndex >= 2, Boolean) _
                                                      And CType(Me.cbRenameKind.SelectedIndex <= 4, Boolean) '日付の時のみ表示
         Me.txtSubKind.Visible = CType(Me.cbRenameKind.SelectedIndex = 5, Boolean)     '文字列の時のみ表示

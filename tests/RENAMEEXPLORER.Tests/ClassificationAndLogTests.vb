@@ -96,13 +96,14 @@ Public Class ClassificationAndLogTests
 
         dlg.lbLogFile.SelectedIndex = 0
         dlg.lbLogFile.SelectedIndex = 1
-        seen = WithDialogs(Sub() dlg.btnRestoreAll.PerformClick(), ok, ok, Choose(2), ok)
+        seen = WithDialogs(Sub() dlg.btnRestoreAll.PerformClick(), ok, ok, Choose(2, True), ok)
         Assert.Equal({"リストの 2 ファイルを復元します。"}, seen.Take(1))
         Assert.Equal({"選択", "復元が完了しました。"}, seen.Skip(2))
         Assert.Equal({"old1.txt", "old2.txt", "コピー ～ old2.txt"}, Directory.GetFileSystemEntries(strDir).Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s, StringComparer.Ordinal))
         dlg.Close()
+        Assert.Equal({"選択"}, WithDialogs(Sub() ShowdlgSelectProcess(strDir, "old1.txt", "old2.txt"), Choose(3)))
         Dim strRestored = Directory.GetFiles(strLogDir, "*L.dat").SelectMany(Function(s) File.ReadAllLines(s))
-        Assert.Contains(strDir & vbTab & "new2.txt" & vbTab & "old2.txt", strRestored)
+        Assert.Contains(strDir & vbTab & "new2.txt" & vbTab & "コピー ～ old2.txt", strRestored)
         f.Close()
     End Sub
 

@@ -32,6 +32,8 @@ Public Class RenameSetupTests
         Dim seen = WithDialogs(Sub() f.tsmiRenameSetup.PerformClick(),
             Sub(d)
                 Dim dlg = CType(d, dlgRenameSetup)
+                dlg.btnCancel.PerformClick()
+                Assert.True(dlg.Visible)
                 Dim s1 = Steps1(dlg)
                 s1(0).cbRenameKind.SelectedIndex = 5
                 s1(0).txtSubKind.Text = "A/"
@@ -60,6 +62,10 @@ Public Class RenameSetupTests
                 dlg.btnPatternNew.PerformClick()
                 dlg.cbRenameCategory.SelectedIndex = 2
                 Steps3(dlg)(0).cbRenameKind.Text = "AB"
+                dlg.btnPatternNew.PerformClick()
+                Assert.Equal({0, 0}, {dlg.cbRenameCategory.SelectedIndex, Steps3(dlg)(0).cbRenameKind.SelectedIndex})
+                dlg.cbRenameCategory.SelectedIndex = 2
+                Steps3(dlg)(0).cbRenameKind.Text = "AB"
                 Steps3(dlg)(1).cbRenameKind.Text = "Conv"
                 Assert.Equal("photo.txt → A007_.TXT", dlg.txtRenameSample.Text)
                 dlg.btnPatternSave.PerformClick()
@@ -69,6 +75,7 @@ Public Class RenameSetupTests
                 dlg.lbRenamePattern.Text = "AB"
                 Assert.Equal({"5", "1"}, Steps1(dlg).Take(2).Select(Function(u) u.cbRenameKind.SelectedIndex.ToString()))
                 Assert.Equal({"A", "3", "7"}, {s1(0).txtSubKind.Text, s1(1).udSubKind1.Value.ToString(), s1(1).udSubKind2.Value.ToString()})
+                Assert.True(s1(1).lblSubKind2.Visible AndAlso s1(1).udSubKind2.Visible)
                 s1(0).txtSubKind.Text = "B"
                 dlg.btnPatternSave.PerformClick()
                 Steps3(dlg)(2).cbRenameKind.Text = "AB"
@@ -76,18 +83,22 @@ Public Class RenameSetupTests
                 Assert.Equal({"AB", "Conv", "（なし）"}, Steps3(dlg).Take(3).Select(Function(u) u.cbRenameKind.Text))
                 dlg.btnPatternDelete.PerformClick()
                 Assert.False(dlg.lbRenamePattern.Items.Contains("Chain"))
+                dlg.btnPatternSave.PerformClick()
+                Assert.Equal(1, dlg.lbRenamePattern.Items.Cast(Of String)().Count(Function(s) s = "Conv"))
+                Assert.Equal(1, Steps3(dlg)(0).cbRenameKind.Items.Cast(Of String)().Count(Function(s) s = "Conv"))
 
                 dlg.lbRenamePattern.Text = "AB"
                 dlg.cbRenameSubFolder.SelectedIndex = 1
                 dlg.btnOK.PerformClick()
             End Sub,
-            TypeNames("", "A/B", "AB"), ok, ok, ok,
+            Reply(DialogResult.Cancel), TypeNames("", "A/B", "AB"), ok, ok, ok,
             TypeNames("Conv"), ok,
             TypeNames("Chain"), ok,
-            ok, ok)
-        Assert.Equal({"リネーム設定", "保存", "入力されていません。", "入力したリネームパターン名には使用できない文字が含まれています。", "保存しました。",
-                      "保存", "保存しました。", "保存", "保存しました。", "AB に上書きし保存します。よろしいですか？", "Chain を削除します。"}, seen)
-        Assert.Equal({"AB", "Chain", "Conv", "", "リネーム設定(&S)"}, f.cmsRenamePattern.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+            ok, ok, TypeNames("Conv"), ok, ok)
+        Assert.Equal({"リネーム設定", "リネームパターンがありません。このまま終了してよろしいですか？", "保存", "入力されていません。", "入力したリネームパターン名には使用できない文字が含まれています。", "保存しました。",
+                      "保存", "保存しました。", "保存", "保存しました。", "AB に上書きし保存します。よろしいですか？", "Chain を削除します。",
+                      "保存", "Conv は既に存在します。上書きしますか？", "保存しました。"}, seen)
+        Assert.Equal({"AB", "Conv", "Chain", "", "リネーム設定(&S)"}, f.cmsRenamePattern.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
         Assert.False(File.Exists(RenamePattern.GetRenamePatternPath("Chain.dat")))
         RenamePattern.LoadFromBinaryFile("AB.dat")
         Assert.Equal("B", RenamePattern.Instance.RenameKindSubKind1(0))

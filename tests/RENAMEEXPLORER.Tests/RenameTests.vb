@@ -22,6 +22,9 @@ Public Class RenameTests
         ChoosePattern(f, "Same")
         Assert.Equal({"same.TXT", "same.TXT", ""}, Names(f.FileList, 2))
         Assert.Equal({Color.Red, Color.Red}, {f.FileList.Items(0).SubItems(2).ForeColor, f.FileList.Items(1).SubItems(2).ForeColor})
+        ClickCheckCell(f, 1)
+        Assert.Equal({Color.Black, Color.Black}, {f.FileList.Items(0).SubItems(2).ForeColor, f.FileList.Items(1).SubItems(2).ForeColor})
+        ClickCheckCell(f, 1)
         Assert.Equal("Same", f.cmsRenamePattern.Items(0).Text)
         Assert.True(CType(f.cmsRenamePattern.Items(0), ToolStripMenuItem).Checked)
 
