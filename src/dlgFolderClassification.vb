@@ -108,14 +108,13 @@ Public Class dlgFolderClassification
     End Sub
 
     Private Sub udFileName1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udFileName1.ValueChanged
-        ' Keeps start <= end. When start steps one past end, end follows it. Only a one-step
-        ' crossing is caught.
-        If udFileName1.Value = udFileName2.Value + 1 Then udFileName2.Value = udFileName1.Value
+        ' Keeps start <= end. When start goes past end, end follows it.
+        If udFileName1.Value > udFileName2.Value Then udFileName2.Value = udFileName1.Value
     End Sub
 
     Private Sub udFileName2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udFileName2.ValueChanged
-        ' Mirror of the start rule. When end steps one below start, start follows it.
-        If udFileName2.Value = udFileName1.Value - 1 Then udFileName1.Value = udFileName2.Value
+        ' Mirror of the start rule. When end goes below start, start follows it.
+        If udFileName2.Value < udFileName1.Value Then udFileName1.Value = udFileName2.Value
     End Sub
 
     Private Sub SetpnlFolderClassification1()

@@ -1551,6 +1551,9 @@ Public Class frmMain
             ' The node's ShellItem is given the new path so that later operations on this node use
             ' it.
             shiFolder.Path = strNewPath
+            ' 子フォルダのノードと表示中のファイル一覧を新しいパスで作り直す
+            tvFolder_BeforeExpand(tvFolder, New TreeViewCancelEventArgs(e.Node, False, TreeViewAction.Unknown))
+            If e.Node.IsSelected Then SetlvFileItem(e.Node)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.CancelEdit = True
@@ -1604,8 +1607,8 @@ Public Class frmMain
 
         ' ドラッグされたデータがListViewItemEX形式か調べる
         If e.Data.GetDataPresent(GetType(ListViewItemEX)) Then
-            If ((e.KeyState And 8) = 8) And ((e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy) Then
-                'CTRLキー(8)が押されている場合はCopyEffectにする
+            If (((e.KeyState And 8) = 8) Or ((Control.ModifierKeys And Keys.Control) = Keys.Control)) And ((e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy) Then
+                'CTRLキー(8)が押されている場合はCopyEffectにする（MonoのX11ドラッグではKeyStateが0のためModifierKeysも見る）
                 e.Effect = DragDropEffects.Copy
             ElseIf (e.AllowedEffect And DragDropEffects.Move) = DragDropEffects.Move Then
                 ' 押されていない場合でMoveの効果が使用できる場合はMoveEffect

@@ -23,6 +23,11 @@ Public Class ClassificationAndLogTests
 
         Dim seen = Classify(f, strDir, Sub(d)
                                            d.lbFolderClassification.SelectedIndex = 0
+                                           d.udFileName2.Value = 5
+                                           d.udFileName1.Value = 9
+                                           Assert.Equal(9D, d.udFileName2.Value)
+                                           d.udFileName2.Value = 4
+                                           Assert.Equal(4D, d.udFileName1.Value)
                                            d.udFileName1.Value = 2
                                            d.udFileName2.Value = 3
                                            d.chkSubFolder.Checked = True

@@ -12,16 +12,21 @@ Public Class FileOperationTests
 
     ''' <summary>
     ''' Drops the selected rows on a folder node as the mouse would after lvFile_ItemDrag, with Ctrl
-    ''' held when copying. DoDragDrop itself waits for a real mouse, so the dragged rows are handed
+    ''' held when copying: as in Mono's X11 drag, KeyState is 0 and Ctrl shows only in Mono's
+    ''' keyboard state. DoDragDrop itself waits for a real mouse, so the dragged rows are handed
     ''' in as lvFile_ItemDrag keeps them.
     ''' </summary>
     Private Shared Sub DropOn(ByVal f As TestMain, ByVal node As TreeNode, ByVal copy As Boolean)
         Dim rows = f.FileList.SelectedItems.Cast(Of ListViewItemEX)().ToArray()
         GetType(frmMain).GetField("DragDropData", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, rows)
         Dim pt As Point = f.tvFolder.PointToScreen(New Point(node.Bounds.X + 2, node.Bounds.Y + 2))
-        Dim e As New DragEventArgs(New DataObject(rows(0)), If(copy, 9, 1), pt.X, pt.Y, DragDropEffects.All, DragDropEffects.None)
+        Dim keyboard = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing)
+        Dim keyStates = CType(keyboard.GetType().GetField("key_state_table", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(keyboard), Byte())
+        keyStates(Keys.ControlKey) = If(copy, CByte(&H80), CByte(0))
+        Dim e As New DragEventArgs(New DataObject(rows(0)), 0, pt.X, pt.Y, DragDropEffects.All, DragDropEffects.None)
         Raise(f.tvFolder, "OnDragOver", e)
         Raise(f.tvFolder, "OnDragDrop", e)
+        keyStates(Keys.ControlKey) = 0
     End Sub
 
     ''' <summary>
@@ -114,10 +119,14 @@ Public Class FileOperationTests
 
     <Fact>
     Public Sub FolderMenuReloadsRenamesDeletesAndShowsPropertiesButGuardsProtectedFolders()
-        Dim f = NewMain()
+        Dim f = NewMain(setup:=Sub()
+                                   SavePattern("P", 1)
+                                   Settings.Instance(0) = "P"
+                               End Sub)
         Dim strRoot = NewFolder()
         Directory.CreateDirectory(Path.Combine(strRoot, "0"))
         Directory.CreateDirectory(Path.Combine(strRoot, "A", "inner"))
+        File.WriteAllText(Path.Combine(strRoot, "A", "f.txt"), "f")
         Directory.CreateDirectory(Path.Combine(strRoot, "B"))
         Dim ok = Reply(DialogResult.OK)
         Dim opening = Sub()
@@ -151,6 +160,7 @@ Public Class FileOperationTests
 
         Dim seen = WithDialogs(Sub()
                                    node = f.tvFolder.SelectedNode
+                                   node.Expand()
                                    For Each strLabel In {"", "x/y", "B", "D"}
                                        EditLabel(f, node, strLabel)
                                    Next
@@ -158,6 +168,8 @@ Public Class FileOperationTests
         Assert.Equal({"入力したフォルダ名には使用できない文字が含まれています。", "入力したフォルダ名は既に存在します。"}, seen)
         Assert.True(Directory.Exists(Path.Combine(strRoot, "D", "inner")))
         Assert.Equal(Path.Combine(strRoot, "D"), CType(node.Tag, ShellItem).Path)
+        Assert.Equal(Path.Combine(strRoot, "D", "inner"), CType(node.Nodes(0).Tag, ShellItem).Path)
+        Assert.Equal(Path.Combine(strRoot, "D", "f.txt"), CType(f.FileList.Items(0), ListViewItemEX).Path)
 
         seen = WithDialogs(Sub() f.cmsiFolderProperty.PerformClick())
         Assert.Equal({"プロパティ"}, seen)
