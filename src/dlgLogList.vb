@@ -65,6 +65,8 @@ Public Class dlgLogList
         ArrayList.Adapter(lbLogFile.Items).Reverse()
         lbLogFile.Items.Add(GetTextFromFileName(strFileName))
         ArrayList.Adapter(lbLogFile.Items).Reverse()
+        ' Mono raises no SelectedIndexChanged here, so the grid is reloaded for the highlighted log.
+        lbLogFile_SelectedIndexChanged(lbLogFile, EventArgs.Empty)
 
         MessageBox.Show("復元が完了しました。", "復元")
     End Sub
@@ -101,6 +103,8 @@ Public Class dlgLogList
         ArrayList.Adapter(lbLogFile.Items).Reverse()
         lbLogFile.Items.Add(GetTextFromFileName(strFileName))
         ArrayList.Adapter(lbLogFile.Items).Reverse()
+        ' Mono raises no SelectedIndexChanged here, so the grid is reloaded for the highlighted log.
+        lbLogFile_SelectedIndexChanged(lbLogFile, EventArgs.Empty)
 
         MessageBox.Show("復元が完了しました。", "復元")
     End Sub

@@ -98,9 +98,8 @@ Public Class ClassificationAndLogTests
         Assert.Equal({"選択された 1 ファイルを復元します。", "選択した復元処理でフォルダの削除を行う場合、フォルダ内のファイル（復元ファイルを除く）も同時に削除されます。よろしいですか？", "復元が完了しました。"}, seen)
         Assert.Equal(3, dlg.lbLogFile.Items.Count)
         Assert.EndsWith("L", CStr(dlg.lbLogFile.Items(0)))
+        Assert.Equal(LoadLogFile(GetFileNameFromText(dlg.lbLogFile.Text)), dlg.dgvLog.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(vbTab, r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.Value))))
 
-        dlg.lbLogFile.SelectedIndex = 0
-        dlg.lbLogFile.SelectedIndex = 1
         seen = WithDialogs(Sub() dlg.btnRestoreAll.PerformClick(), ok, ok, Choose(2, True), ok)
         Assert.Equal({"リストの 2 ファイルを復元します。"}, seen.Take(1))
         Assert.Equal({"選択", "復元が完了しました。"}, seen.Skip(2))

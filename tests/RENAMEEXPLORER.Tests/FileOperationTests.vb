@@ -83,6 +83,9 @@ Public Class FileOperationTests
                         DropOn(f, nodeTarget, False)
                         Assert.False(File.Exists(Path.Combine(strA, "d.txt")))
                         Assert.Equal({"b.txt", "c.txt", "d.txt"}, Names(f.FileList))
+                        Dim flags = Names(f.FileList, 1)
+                        Raise(f.FileList, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, -20, 10, 0))
+                        Assert.Equal(flags, Names(f.FileList, 1))
                     End Sub)
 
         SelectFolder(f, strA)
