@@ -74,7 +74,6 @@ Public Class frmMain
                 System.IO.File.Copy(strPattern, RenamePattern.GetRenamePatternPath(System.IO.Path.GetFileName(strPattern)))
             Next
         End If
-        System.IO.Directory.CreateDirectory(System.IO.Path.Combine(strDataPath, "RenamePattern"))
         System.IO.Directory.CreateDirectory(System.IO.Path.Combine(strDataPath, "Log"))
 
         ' 設定読込
