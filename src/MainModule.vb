@@ -382,9 +382,15 @@ Module MainModule
     'すべてのフォルダーのパスを返す
     Private Function GetTargetFolder(ByVal strPath As String, ByVal strDeleteString As String) As String
         ' The parent folder prefix is shown as "...", e.g. "C:\a\b" under "C:\a" becomes "...\b".
-        ' Subfolders follow their parent depth-first, one per CR LF line.
-        Dim buf As String = strPath.Replace(strDeleteString, "...")
-        Dim strDirectories() As String = System.IO.Directory.GetDirectories(strPath)
+        ' Subfolders follow their parent depth-first, one per CR LF line. Under a drive root,
+        ' strDeleteString is Nothing and paths are shown whole. A folder that cannot be read is
+        ' listed without its subfolders.
+        Dim buf As String = If(strDeleteString Is Nothing, strPath, strPath.Replace(strDeleteString, "..."))
+        Dim strDirectories() As String = {}
+        Try
+            strDirectories = System.IO.Directory.GetDirectories(strPath)
+        Catch ex As Exception
+        End Try
 
         For Each strDir As String In strDirectories
             If buf <> "" Then

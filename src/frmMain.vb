@@ -244,9 +244,9 @@ Public Class frmMain
         End If
 
         ' 表示されているファイル存在チェック
-        If Settings.Instance.RenameSubFolderIndex <> 0 AndAlso lvFile.Items.Count = 0 Then
-            ' Reached only when RenameSubFolderIndex is not 0. With 0, an empty list still goes on
-            ' to GoRename.
+        If Settings.Instance.RenameSubFolderIndex = 0 AndAlso lvFile.Items.Count = 0 Then
+            ' Reached only when subfolders are not renamed. With them, an empty list still goes on
+            ' to GoRename, which renames the files in the subfolders.
             MessageBox.Show("リネームを行うファイルがありません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
@@ -2512,9 +2512,13 @@ Public Class frmMain
                 ' エラーがあれば処理を中断する
                 '=====================================================================
                 If NewFileName Is Nothing Then
-                    ' When GetRenameName returns Nothing, naming stops here. Later rows keep their
-                    ' previous column 2 text. Their strSrcFile slots stay Nothing, which VB
-                    ' compares equal to "", so the duplicate pass skips them as well.
+                    ' When GetRenameName returns Nothing, naming stops here. This row and the later
+                    ' rows lose the names an earlier pattern gave them, so none is renamed to one.
+                    ' Their strSrcFile slots stay Nothing, which VB compares equal to "", so the
+                    ' duplicate pass skips them as well.
+                    For i = lvFile.Items.IndexOf(itmFile) To lvFile.Items.Count - 1
+                        lvFile.Items(i).SubItems(2).Text = ""
+                    Next
                     strFileName = ""
                     Exit For
                 Else
@@ -2691,7 +2695,7 @@ Public Class frmMain
     ''' Renames files under strPath and returns how many moves succeeded, including those in
     ''' subfolders. strDeleteString is cut from the path shown in the status bar. With a target of
     ''' C:\Photos\2020 and C:\Photos passed in, the subfolder C:\Photos\2020\Jan shows as
-    ''' "...\2020\Jan".
+    ''' "...\2020\Jan". A drive root has no parent, so Nothing comes in and paths are shown whole.
     ''' </summary>
     Private Function GoRename(ByVal strPath As String, ByVal strDeleteString As String) As Integer
         '=====================================================================
@@ -2722,7 +2726,7 @@ Public Class frmMain
         ' disk instead.
         If strPath = CType(tvFolder.SelectedNode.Tag, ShellItem).Path Then
             'strPath : リネームを行うフォルダ選択のパス
-            ResetpbInfo(ssStatus, "リネーム中... (" & strPath.Replace(strDeleteString, "...") & ")", lvFile.Items.Count)
+            ResetpbInfo(ssStatus, "リネーム中... (" & If(strDeleteString Is Nothing, strPath, strPath.Replace(strDeleteString, "...")) & ")", lvFile.Items.Count)
 
             ' Files are renamed one at a time in list order. A target name still held by a later
             ' item in the same batch therefore counts as existing and brings up the choice dialog.
@@ -2811,13 +2815,19 @@ Public Class frmMain
             ' リネームを行うフォルダ選択のパスじゃない
             ' フォルダ内の全てのファイルをチェックする
             '=====================================================================
-            strFiles = System.IO.Directory.GetFiles(strPath)
+            Try
+                strFiles = System.IO.Directory.GetFiles(strPath)
+            Catch ex
+                ' A subfolder that cannot be read, for example when access is denied, is left as
+                ' it is, as the file list does.
+                Return intCount
+            End Try
             Array.Sort(strFiles, StringComparer.OrdinalIgnoreCase)
 
             ' The progress bar maximum is twice the file count. The filter pass takes one step per
             ' file, skipped files are added in one step, and each remaining file takes one more.
             ' For example, 10 files with 7 kept gives 10 + 3 + 7 = 20.
-            ResetpbInfo(ssStatus, "リネーム中... (" & strPath.Replace(strDeleteString, "...") & ")", strFiles.Count * 2)
+            ResetpbInfo(ssStatus, "リネーム中... (" & If(strDeleteString Is Nothing, strPath, strPath.Replace(strDeleteString, "...")) & ")", strFiles.Count * 2)
 
             ' strNewNames always keeps one spare slot past the last kept name. The ReDim after the
             ' loop drops that slot, so 3 kept names shrink from length 4 to 3, and none kept
@@ -2868,6 +2878,8 @@ Public Class frmMain
             ' リネーム名取得
             '=====================================================================
             strRenameNames = GetRenameFileName(strNewNames, strPath)
+            ' GetRenameFileName gives Nothing when the pattern fails, and then no file here is renamed.
+            If strRenameNames Is Nothing Then ReDim strRenameNames(-1)
 
             ' In subfolders every file that passes the hidden-file and extension checks is
             ' renamed. There are no per-file check flags here, and files follow name order.

@@ -13,6 +13,8 @@ Public Class RenameTests
                                    Settings.Instance(0) = "Name"
                                    Settings.Instance(1) = "Same"
                                    Settings.Instance(2) = "Blank"
+                                   SavePattern("Gone", 1)
+                                   Settings.Instance(3) = "Gone"
                                    Settings.Instance.ChangeExtensionIndex = 1
                                End Sub)
         SelectFolder(f, NewFolder("a.txt", "b.txt", "c.jpg"))
@@ -33,6 +35,11 @@ Public Class RenameTests
         ChoosePattern(f, "Blank")
         Assert.Equal({".TXT", ".TXT", ""}, Names(f.FileList, 2))
         Assert.Equal(Color.Red, f.FileList.Items(0).SubItems(2).ForeColor)
+
+        ChoosePattern(f, "Name")
+        File.Delete(RenamePattern.GetRenamePatternPath("Gone.dat"))
+        Assert.Equal({"リネームパターン Gone が見つかりません。"}, WithDialogs(Sub() ChoosePattern(f, "Gone")))
+        Assert.Equal({"", "", ""}, Names(f.FileList, 2))
         f.Close()
     End Sub
 
@@ -60,6 +67,35 @@ Public Class RenameTests
         Dim strLogs = Directory.GetFiles(Path.Combine(strDataPath, "Log"), "*R.dat")
         Assert.Matches("^\d{14}R\.dat$", Path.GetFileName(strLogs.Single()))
         Assert.Equal({strDir & vbTab & "a.txt" & vbTab & "コピー ～ x_a.txt", strDir & vbTab & "b.txt" & vbTab & "x_b.txt", Path.Combine(strDir, "sub") & vbTab & "c.txt" & vbTab & "x_c.txt"}, File.ReadAllLines(strLogs.Single()))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RenameGoesThroughAnEmptyFolderAFailingPatternAndADriveRoot()
+        Dim f = NewMain(setup:=Sub()
+                                   SavePattern("X", 1, {"1", "0", "1", "x_"})
+                                   Settings.Instance(0) = "X"
+                                   Settings.Instance.RenameSubFolderIndex = 1
+                               End Sub)
+        Dim strSub = Path.Combine(NewFolder(), "sub")
+        Directory.CreateDirectory(strSub)
+        File.WriteAllText(Path.Combine(strSub, "c.txt"), "c")
+        SelectFolder(f, Path.GetDirectoryName(strSub))
+        Dim seen = WithDialogs(Sub() f.tsmiRename.PerformClick(), Reply(DialogResult.OK))
+        Assert.Equal("1 ファイルのリネームに成功しました。", seen.Last())
+        Assert.Equal({"x_c.txt"}, Files(strSub))
+
+        File.Delete(RenamePattern.GetRenamePatternPath("X.dat"))
+        seen = WithDialogs(Sub() f.tsmiRename.PerformClick(), Reply(DialogResult.OK))
+        Assert.Equal({"リネームパターン X が見つかりません。", "0 ファイルのリネームに成功しました。"}, seen.Skip(1))
+        Assert.Equal({"x_c.txt"}, Files(strSub))
+
+        Settings.Instance.RenameSubFolderIndex = 0
+        WithDialogs(Sub() f.tvFolder.SelectedNode = f.tvFolder.Nodes(0))
+        Raise(f.FileList, "OnColumnClick", New ColumnClickEventArgs(1))
+        Assert.All(Names(f.FileList, 1), Sub(s) Assert.Equal("0", s))
+        seen = WithDialogs(Sub() f.tsmiRename.PerformClick(), Reply(DialogResult.OK), Reply(DialogResult.OK))
+        Assert.Contains("0 ファイルのリネームに成功しました。", seen)
         f.Close()
     End Sub
 
