@@ -1129,7 +1129,12 @@ Public Class frmMain
 
         For Each itmFile In lvFile.SelectedItems
             ' The loop goes over every selected item, though only a focused item is checked above.
-            Process.Start(itmFile.Path)
+            ' A file that no program opens is reported, as LoadHelp reports the help page.
+            Try
+                Process.Start(itmFile.Path)
+            Catch ex As System.ComponentModel.Win32Exception
+                MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         Next
     End Sub
 

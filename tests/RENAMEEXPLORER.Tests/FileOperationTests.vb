@@ -110,6 +110,13 @@ Public Class FileOperationTests
         Dim strOpened As String = Path.Combine(strRoot, "opened")
         OpenWithRecorder(strOpened, Sub() f.cmsiOpen.PerformClick())
         Assert.Equal(Path.Combine(strA, "e.txt"), File.ReadAllText(strOpened).Trim())
+        Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", strRoot)
+        Try
+            Assert.Single(WithDialogs(Sub() f.cmsiOpen.PerformClick()))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", strPath)
+        End Try
 
         seen = WithDialogs(Sub() f.cmsiFileProperty.PerformClick(),
             Sub(d)
