@@ -190,8 +190,13 @@ Public Class dlgFolderClassification
         'サブフォルダ
         If chkSubFolder.Checked Then
             ' Subfolders are listed before any folder is created here, so the new class folders
-            ' are not walked into. Subfolders are also sorted before this folder's own files.
-            strDirectories = IO.Directory.GetDirectories(strPath)
+            ' are not walked into. Subfolders are also sorted before this folder's own files. A
+            ' folder that cannot be read, for example when access is denied, is left as it is.
+            Try
+                strDirectories = IO.Directory.GetDirectories(strPath)
+            Catch ex As Exception
+                Return 0
+            End Try
             For Each strDirectory In strDirectories
                 intFolderCount += GoFolderClassification(strDirectory, strDeleteString)
             Next
@@ -199,7 +204,8 @@ Public Class dlgFolderClassification
 
         ' The progress bar maximum is the file count. The bar advances for hidden files too.
         strFiles = IO.Directory.GetFiles(strPath)
-        ResetpbInfo(pbInfo, lblInfo, "分類中... (" & strPath.Replace(strDeleteString, "...") & ")", strFiles.Count)
+        ' Under a drive root strDeleteString is Nothing, and the path is shown whole.
+        ResetpbInfo(pbInfo, lblInfo, "分類中... (" & If(strDeleteString Is Nothing, strPath, strPath.Replace(strDeleteString, "...")) & ")", strFiles.Count)
 
         Select Case lbFolderClassification.SelectedIndex
             Case 0          'ファイル名
@@ -313,11 +319,11 @@ Public Class dlgFolderClassification
     Private Sub MoveFile(ByVal strPath As String, ByVal strFile As String, ByVal strNewFile As String)
         Try
             ' AllDialogs shows the Windows progress and conflict dialogs. With DoNothing, a user
-            ' cancel does not throw.
+            ' cancel does not throw, so only a file that has left its place is logged.
             My.Computer.FileSystem.MoveFile(IO.Path.Combine(strPath, strFile), IO.Path.Combine(strPath, strNewFile), Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
 
             'ログ
-            AddLogString(strPath, strFile, strNewFile)
+            If IO.File.Exists(IO.Path.Combine(strPath, strFile)) = False Then AddLogString(strPath, strFile, strNewFile)
         Catch ex As Exception
             ' A failed move is reported and the loop continues with the next file.
             MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
