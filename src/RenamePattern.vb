@@ -139,16 +139,17 @@ Public Class RenamePattern
         Dim strFilePath As String = GetRenamePatternPath(strFileName)
         ' This throws if the file is missing. Instance is replaced only after Deserialize and the
         ' cast succeed, so a failed load keeps the current pattern.
-        Dim fs As New FileStream(strFilePath, FileMode.Open, FileAccess.Read)
-        Dim bf As New BinaryFormatter()
-        'このアプリケーションの型以外は復元しない
-        bf.Binder = New RenamePatternBinder()
+        Dim obj As Object
+        Using fs As New FileStream(strFilePath, FileMode.Open, FileAccess.Read)
+            Dim bf As New BinaryFormatter()
+            'このアプリケーションの型以外は復元しない
+            bf.Binder = New RenamePatternBinder()
 
-        '読み込んで逆シリアル化する
-        Dim obj As Object = bf.Deserialize(fs)
+            '読み込んで逆シリアル化する
+            obj = bf.Deserialize(fs)
 
-        '閉じる
-        fs.Close()
+            '閉じる
+        End Using
 
         'RenamePattern.Instanceを復元
         RenamePattern.Instance = CType(obj, RenamePattern)
@@ -156,15 +157,15 @@ Public Class RenamePattern
     Public Shared Sub SaveToBinaryFile(ByVal strFileName As String)
         Dim strFilePath As String = GetRenamePatternPath(strFileName)
         ' FileMode.Create overwrites an existing pattern with the same name.
-        Dim fs As New FileStream( _
+        Using fs As New FileStream( _
             strFilePath, FileMode.Create, FileAccess.Write)
-        Dim bf As New BinaryFormatter()
+            Dim bf As New BinaryFormatter()
 
-        'シリアル化し、バイナリファイルに書き込む
-        bf.Serialize(fs, RenamePattern.Instance)
+            'シリアル化し、バイナリファイルに書き込む
+            bf.Serialize(fs, RenamePattern.Instance)
 
-        '閉じる
-        fs.Close()
+            '閉じる
+        End Using
     End Sub
     ''' <summary>
     ''' For "a.dat" this gives Documents\ProductName\RenamePattern\a.dat; an empty name gives the

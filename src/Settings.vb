@@ -96,11 +96,12 @@ Public Class Settings
         Dim strFilePath = GetSettingPath()
         ' Throws if the file does not exist. Instance is replaced only after deserializing
         ' succeeds, so any failure leaves the current settings in place.
-        Dim fs = New FileStream(strFilePath, FileMode.Open, FileAccess.Read)
-        Dim xmlSer = New System.Xml.Serialization.XmlSerializer(GetType(Settings))
-        Dim obj As Object = xmlSer.Deserialize(fs)
-        'ファイルストリームを閉じる
-        fs.Close()
+        Dim obj As Object
+        Using fs = New FileStream(strFilePath, FileMode.Open, FileAccess.Read)
+            Dim xmlSer = New System.Xml.Serialization.XmlSerializer(GetType(Settings))
+            obj = xmlSer.Deserialize(fs)
+            'ファイルストリームを閉じる
+        End Using
         'Singletonオブジェクトに代入
         Settings.Instance = CType(obj, Settings)
 
@@ -110,28 +111,29 @@ Public Class Settings
         Dim strFilePath = GetSettingPath()
 
         ' FileMode.Create truncates an existing file before writing.
-        Dim fs = New FileStream(strFilePath, _
+        Using fs = New FileStream(strFilePath, _
                             FileMode.Create, _
                             FileAccess.Write)
-        Dim xmlSer = New System.Xml.Serialization.XmlSerializer(GetType(Settings))
-        xmlSer.Serialize(fs, Settings.Instance)
-        fs.Close()
+            Dim xmlSer = New System.Xml.Serialization.XmlSerializer(GetType(Settings))
+            xmlSer.Serialize(fs, Settings.Instance)
+        End Using
     End Sub
 
     Public Shared Sub LoadFromBinaryFile()
         '復元
         Dim strFilePath = GetSettingPath()
-        Dim fs As New System.IO.FileStream(strFilePath, _
+        Dim obj As Object
+        Using fs As New System.IO.FileStream(strFilePath, _
             System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
-        Dim f As New _
-            System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-        ' The binder must be set before Deserialize. With it, any type name outside the three
-        ' cases in SettingsBinder stops the load with a SerializationException.
-        f.Binder = New SettingsBinder()
+            Dim f As New _
+                System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            ' The binder must be set before Deserialize. With it, any type name outside the three
+            ' cases in SettingsBinder stops the load with a SerializationException.
+            f.Binder = New SettingsBinder()
 
-        Dim obj As Object = f.Deserialize(fs)
-        fs.Close()
+            obj = f.Deserialize(fs)
+        End Using
         'Singletonオブジェクトに代入
         Settings.Instance = CType(obj, Settings)
 
@@ -142,14 +144,14 @@ Public Class Settings
     Public Shared Sub SaveToBinaryFile()
         'バイナリシリアライズ
         Dim strFilePath = GetSettingPath()
-        Dim fs As New System.IO.FileStream(strFilePath, _
+        Using fs As New System.IO.FileStream(strFilePath, _
                 System.IO.FileMode.Create, System.IO.FileAccess.Write)
 
-        Dim f As New _
-            System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            Dim f As New _
+                System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
 
-        f.Serialize(fs, Settings.Instance)
-        fs.Close()
+            f.Serialize(fs, Settings.Instance)
+        End Using
     End Sub
 
     '設定ファイルに含まれる型のみ復元を許可する
@@ -333,6 +335,19 @@ Public Class Settings
         End Get
         Set(ByVal Value As String)
             _RenamePattern(Index) = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The whole pattern array, which the XML methods read and write; XmlSerializer skips the
+    ''' indexed property above.
+    ''' </summary>
+    Public Property RenamePatterns() As String()
+        Get
+            Return _RenamePattern
+        End Get
+        Set(ByVal Value As String())
+            _RenamePattern = Value
         End Set
     End Property
 

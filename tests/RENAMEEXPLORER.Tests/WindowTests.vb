@@ -64,6 +64,11 @@ Public Class WindowTests
         Assert.Equal(15, Settings.Instance.RenamePatternCount)
         Assert.Equal({"p1", "p0", "", "リネーム設定(&S)"}, f.cmsRenamePattern.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
         f.Close()
+
+        Settings.SaveToXmlFile()
+        Settings.Instance = Nothing
+        Settings.LoadFromXmlFile()
+        Assert.Equal({"p1", "p0"}, {Settings.Instance(0), Settings.Instance(1)})
     End Sub
 
 End Class
