@@ -97,43 +97,43 @@ Module MainModule
             Using fs As IO.FileStream = IO.File.OpenRead(strPath)
                 ' Only property metadata is needed, so the image data is not validated. The stream
                 ' stays open inside Using while the image is in use. Any failure returns "".
-                Dim img As Image = Image.FromStream(fs, False, False)
-                Dim pi As Int32() = img.PropertyIdList
-                Dim v As Int64
-                s = ""
-                ' Both properties must exist; a missing one gives "" instead of a half-built "W x
-                ' " string.
-                Dim idx As Integer = Array.IndexOf(pi, &HA002)
-                If idx = -1 Then
-                    Return ""
-                End If
-                v = 0
-                For i As Integer = 0 To img.PropertyItems(idx).Value.Length - 1
-                    If i = 0 Then
-                        v += img.PropertyItems(idx).Value(i)
-                    Else
-                        v += img.PropertyItems(idx).Value(i) * 256 ^ (2 ^ (i - 1))
+                Using img As Image = Image.FromStream(fs, False, False)
+                    Dim pi As Int32() = img.PropertyIdList
+                    Dim v As Int64
+                    s = ""
+                    ' Both properties must exist; a missing one gives "" instead of a half-built "W x
+                    ' " string.
+                    Dim idx As Integer = Array.IndexOf(pi, &HA002)
+                    If idx = -1 Then
+                        Return ""
                     End If
-                Next
-                s += v.ToString
+                    v = 0
+                    For i As Integer = 0 To img.PropertyItems(idx).Value.Length - 1
+                        If i = 0 Then
+                            v += img.PropertyItems(idx).Value(i)
+                        Else
+                            v += img.PropertyItems(idx).Value(i) * 256 ^ (2 ^ (i - 1))
+                        End If
+                    Next
+                    s += v.ToString
 
-                s += " x "
-                idx = Array.IndexOf(pi, &HA003)
-                If idx = -1 Then
-                    Return ""
-                End If
-                v = 0
-                For i As Integer = 0 To img.PropertyItems(idx).Value.Length - 1
-                    If i = 0 Then
-                        v += img.PropertyItems(idx).Value(i)
-                    Else
-                        v += img.PropertyItems(idx).Value(i) * 256 ^ (2 ^ (i - 1))
+                    s += " x "
+                    idx = Array.IndexOf(pi, &HA003)
+                    If idx = -1 Then
+                        Return ""
                     End If
-                Next
-                s += v.ToString
+                    v = 0
+                    For i As Integer = 0 To img.PropertyItems(idx).Value.Length - 1
+                        If i = 0 Then
+                            v += img.PropertyItems(idx).Value(i)
+                        Else
+                            v += img.PropertyItems(idx).Value(i) * 256 ^ (2 ^ (i - 1))
+                        End If
+                    Next
+                    s += v.ToString
 
-                img.Dispose()
-                Return s
+                    Return s
+                End Using
             End Using
 
         Catch ex As Exception
@@ -148,20 +148,20 @@ Module MainModule
     Public Function GetFileTakeTime(ByVal strPath As String) As Date '撮影日時
         Try
             Using fs As IO.FileStream = IO.File.OpenRead(strPath)
-                Dim img As Image = Image.FromStream(fs, False, False)
-                Dim pi As Int32() = img.PropertyIdList
-                Dim idx As Integer = Array.IndexOf(pi, &H9003)
-                If idx = -1 Then
-                    Return Nothing
-                End If
-                Dim s As String = System.Text.Encoding.ASCII.GetString(img.PropertyItems(idx).Value)
-                ' The property is NUL-padded ASCII, and ParseExact fails unless the padding is
-                ' trimmed.
-                s = s.Trim(ControlChars.NullChar)
-                Dim d As Date = Date.ParseExact(s, "yyyy:MM:dd HH:mm:ss", Nothing)
+                Using img As Image = Image.FromStream(fs, False, False)
+                    Dim pi As Int32() = img.PropertyIdList
+                    Dim idx As Integer = Array.IndexOf(pi, &H9003)
+                    If idx = -1 Then
+                        Return Nothing
+                    End If
+                    Dim s As String = System.Text.Encoding.ASCII.GetString(img.PropertyItems(idx).Value)
+                    ' The property is NUL-padded ASCII, and ParseExact fails unless the padding is
+                    ' trimmed.
+                    s = s.Trim(ControlChars.NullChar)
+                    Dim d As Date = Date.ParseExact(s, "yyyy:MM:dd HH:mm:ss", Nothing)
 
-                img.Dispose()
-                Return d
+                    Return d
+                End Using
             End Using
 
         Catch ex As Exception

@@ -56,7 +56,13 @@ Public Class dlgSelectProcess
          Marshal.SizeOf(TypeInfo), _
          SHGFI_ICON)
 
-        Me.pbFileIcon.Image = System.Drawing.Icon.FromHandle(TypeInfo.hIcon).ToBitmap()
+        ' A failed call leaves no icon. The bitmap is a copy, so the icon and its handle are freed.
+        If TypeInfo.hIcon <> IntPtr.Zero Then
+            Using icoFile As Icon = System.Drawing.Icon.FromHandle(TypeInfo.hIcon)
+                Me.pbFileIcon.Image = icoFile.ToBitmap()
+            End Using
+            DestroyIcon(TypeInfo.hIcon.ToInt32())
+        End If
 
     End Sub
 
