@@ -319,9 +319,10 @@ Module MainModule
     End Function
 
     Public Function GetTextFromFileName(ByVal strFileName As String) As String
-        ' Inverse of GetFileNameFromText: "yyyy/MM/dd HH:mm:ss" text becomes "yyyyMMddHHmmss.dat"
-        ' and back. Inserts run from the highest index down so each one leaves the earlier
-        ' positions unchanged. The input needs at least 14 characters.
+        ' Inverse of GetFileNameFromText for log names: "yyyy/MM/dd HH:mm:ss R" text becomes
+        ' "yyyyMMddHHmmssR.dat" and back, the space at 14 setting the kind letter (R, F or L)
+        ' apart. Inserts run from the highest index down so each one leaves the earlier positions
+        ' unchanged. The input needs at least 14 characters.
         Return strFileName.Insert(14, " ").Insert(12, ":").Insert(10, ":").Insert(8, " ").Insert(6, "/").Insert(4, "/").Replace(".dat", "")
     End Function
 
