@@ -8,12 +8,12 @@ Public Class dlgRenameSetup
     Private strRenamePattern As String
     Private cmsRenamepattern As ContextMenuStrip
     ''' <summary>
-    ''' Bounds of 4 give five steps per kind (indexes 0 to 4). The arrays stay empty until the
-    ''' SetpnlCategory methods fill them in Load.
+    ''' One control per step of a pattern, RenameProcessCount per kind. The arrays stay empty until
+    ''' the SetpnlCategory methods fill them in Load.
     ''' </summary>
-    Private ucKind1(4) As ucRenameCategory1
-    Private ucKind2(4) As ucRenameCategory2
-    Private ucKind3(4) As ucRenameCategory3
+    Private ucKind1(RenameProcessCount - 1) As ucRenameCategory1
+    Private ucKind2(RenameProcessCount - 1) As ucRenameCategory2
+    Private ucKind3(RenameProcessCount - 1) As ucRenameCategory3
 
     Public Sub New(ByVal Path As String, ByVal RenamePattern As String, ByVal cms As ContextMenuStrip)
         ' この呼び出しは、Windows フォーム デザイナで必要です。

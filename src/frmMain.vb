@@ -288,7 +288,7 @@ Public Class frmMain
         For Each fileitem In lvFile.Items
             ' Red in column 2 comes from SetRenameFileName. Both prompts are asked at most once,
             ' however many rows are red.
-            If fileitem.SubItems(2).ForeColor = Color.Red Then
+            If fileitem.SubItems(RenameColumnIndex).ForeColor = Color.Red Then
                 If MessageBox.Show("リネーム名が重複している、もしくは変換できないリネーム名となっています。このまま続行してよろしいですか？", "リネーム", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Cancel Then
                     Exit Sub
                 End If
@@ -1756,7 +1756,7 @@ Public Class frmMain
         End If
 
         ' Only a click on column 1, the check column, toggles the item between "1" and "0".
-        If htiResult.Item.SubItems.IndexOf(htiResult.SubItem) <> 1 Then
+        If htiResult.Item.SubItems.IndexOf(htiResult.SubItem) <> CheckColumnIndex Then
             Exit Sub
         End If
 
@@ -1788,20 +1788,20 @@ Public Class frmMain
         Dim strSortMode As String
 
         ' Column 2 holds the computed new name and cannot be sorted.
-        If e.Column = 2 Then
+        If e.Column = RenameColumnIndex Then
             Exit Sub
-        ElseIf e.Column = 1 Then
+        ElseIf e.Column = CheckColumnIndex Then
             ' 選択列クリック
-            If lvFile.Columns(1).Text = "0" Then
+            If lvFile.Columns(CheckColumnIndex).Text = "0" Then
                 ' Column 1's header text holds the select-all state. Clicking it flips the header,
                 ' and every row then copies the header's value.
-                lvFile.Columns(1).Text = "1"
+                lvFile.Columns(CheckColumnIndex).Text = "1"
             Else
-                lvFile.Columns(1).Text = "0"
+                lvFile.Columns(CheckColumnIndex).Text = "0"
             End If
 
             For Each itmFiles In lvFile.Items
-                itmFiles.SubItems.Item(1).Text = lvFile.Columns(1).Text
+                itmFiles.SubItems.Item(CheckColumnIndex).Text = lvFile.Columns(CheckColumnIndex).Text
             Next itmFiles
         Else
             ' After sorting, the names are recomputed, because list order affects them.
@@ -1987,7 +1987,7 @@ Public Class frmMain
             My.Computer.FileSystem.MoveFile(lviFile.Path, strNewPath)
 
             ' 既存のアイテムを削除し、変更したアイテムを再作成する
-            lviNewFile = GetListViewItem(strNewPath, CType(lviFile.SubItems(1).Text, Integer))
+            lviNewFile = GetListViewItem(strNewPath, CType(lviFile.SubItems(CheckColumnIndex).Text, Integer))
             ' The replacement item keeps the old check flag and is added at the end of the list.
             ' If the new name no longer passes the hidden-file or extension checks,
             ' GetListViewItem returns Nothing and the file drops out of the list.
@@ -2254,7 +2254,7 @@ Public Class frmMain
         lvFile.Items.Clear()
         ' The column 1 header text holds the "select all" state. Resetting it to "1" means the
         ' next header click sets every row to "0".
-        lvFile.Columns(1).Text = "1"    ' 全選択で選択状態に戻す
+        lvFile.Columns(CheckColumnIndex).Text = "1"    ' 全選択で選択状態に戻す
 
         shiFolder = CType(tnNode.Tag, ShellItem)
 
@@ -2408,8 +2408,8 @@ Public Class frmMain
         ' アイコンイメージ関連情報取得
         '=====================================================================
         shellinfo = New SHFILEINFO
-        ' The flag value passed here is used as given. The only part of the result read is hIcon.
-        hImg = SHGetFileInfo(strFile, 0, shellinfo, Marshal.SizeOf(shellinfo), 1297)
+        ' The only part of the result read is hIcon.
+        hImg = SHGetFileInfo(strFile, 0, shellinfo, Marshal.SizeOf(shellinfo), SHGFI_ICON Or SHGFI_SMALLICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_TYPENAME)
 
         ' Icons are cached by extension without the dot. All files with the same extension
         ' therefore show the first icon loaded for it, and "JPG" and "jpg" get separate entries.
@@ -2503,8 +2503,8 @@ Public Class frmMain
 
             ' An item is excluded when its column 1 holds "0". Excluded items get an empty new
             ' name and an empty slot in strSrcFile, so the duplicate pass skips them.
-            If itmFile.SubItems(1).Text = "0" Then
-                itmFile.SubItems(2).Text = ""
+            If itmFile.SubItems(CheckColumnIndex).Text = "0" Then
+                itmFile.SubItems(RenameColumnIndex).Text = ""
                 strSrcFile(lvFile.Items.IndexOf(itmFile)) = ""
             Else
                 '=====================================================================
@@ -2522,7 +2522,7 @@ Public Class frmMain
                     ' Their strSrcFile slots stay Nothing, which VB compares equal to "", so the
                     ' duplicate pass skips them as well.
                     For i = lvFile.Items.IndexOf(itmFile) To lvFile.Items.Count - 1
-                        lvFile.Items(i).SubItems(2).Text = ""
+                        lvFile.Items(i).SubItems(RenameColumnIndex).Text = ""
                     Next
                     strFileName = ""
                     Exit For
@@ -2541,8 +2541,8 @@ Public Class frmMain
                         str拡張子 = str拡張子.ToLower
                     End If
 
-                    itmFile.SubItems(2).Text = strFileName & str拡張子
-                    strSrcFile(lvFile.Items.IndexOf(itmFile)) = itmFile.SubItems(2).Text
+                    itmFile.SubItems(RenameColumnIndex).Text = strFileName & str拡張子
+                    strSrcFile(lvFile.Items.IndexOf(itmFile)) = itmFile.SubItems(RenameColumnIndex).Text
                 End If
             End If
         Next
@@ -2556,7 +2556,7 @@ Public Class frmMain
 
             ' リネーム対象外は無視
             If strSrcFile(i) = "" Then
-                lvFile.Items(i).SubItems.Item(2).ForeColor = Color.Black
+                lvFile.Items(i).SubItems.Item(RenameColumnIndex).ForeColor = Color.Black
                 Continue For
             End If
 
@@ -2570,11 +2570,11 @@ Public Class frmMain
             ' 0 and 2 turn red and row 1 stays black. A base name left empty by the pattern also
             ' turns red.
             If System.IO.Path.GetFileNameWithoutExtension(strFile) = "" Then
-                lvFile.Items(i).SubItems.Item(2).ForeColor = Color.Red
+                lvFile.Items(i).SubItems.Item(RenameColumnIndex).ForeColor = Color.Red
             ElseIf strSrcFile.Contains(strFile) = True Then
-                lvFile.Items(i).SubItems.Item(2).ForeColor = Color.Red
+                lvFile.Items(i).SubItems.Item(RenameColumnIndex).ForeColor = Color.Red
             Else
-                lvFile.Items(i).SubItems.Item(2).ForeColor = Color.Black
+                lvFile.Items(i).SubItems.Item(RenameColumnIndex).ForeColor = Color.Black
             End If
             strSrcFile(i) = strFile
         Next
@@ -2741,38 +2741,38 @@ Public Class frmMain
 
 
                 ' チェックされていないので無視
-                If lviFile.SubItems(1).Text = "0" Then
+                If lviFile.SubItems(CheckColumnIndex).Text = "0" Then
                     Continue For
                 End If
 
                 ' A row is skipped when its name is unchanged or its new base name is empty. A row
                 ' marked red for a duplicate still goes ahead, and the collision check below then
                 ' applies.
-                If lviFile.Text = lviFile.SubItems(2).Text Then
+                If lviFile.Text = lviFile.SubItems(RenameColumnIndex).Text Then
                     ' 同一の名前なので無視
                     Continue For
                 End If
 
                 ' リネーム名が空の場合は無視
-                If System.IO.Path.GetFileNameWithoutExtension(lviFile.SubItems(2).Text) = "" Then
+                If System.IO.Path.GetFileNameWithoutExtension(lviFile.SubItems(RenameColumnIndex).Text) = "" Then
                     Continue For
                 End If
 
                 ' リネーム後のファイルパス
-                strNewFilePath = System.IO.Path.Combine(strPath, lviFile.SubItems(2).Text)
+                strNewFilePath = System.IO.Path.Combine(strPath, lviFile.SubItems(RenameColumnIndex).Text)
 
                 ' リネーム後のパスが存在している場合は処理方法を選択させる
                 ' 大文字小文字だけ変更の場合は、一旦移動してからその後に大文字小文字だけ変更する処理を行う
-                If lviFile.Text.ToLower <> lviFile.SubItems(2).Text.ToLower AndAlso System.IO.File.Exists(strNewFilePath) Then
+                If lviFile.Text.ToLower <> lviFile.SubItems(RenameColumnIndex).Text.ToLower AndAlso System.IO.File.Exists(strNewFilePath) Then
                     ' Option 1 keeps the target path and the move then replaces the existing file.
                     ' Option 2 renames to the name from CreateCopyFile, option 3 skips this file,
                     ' and option 4 stops the whole run.
-                    ShowdlgSelectProcess(strPath, lviFile.Text, lviFile.SubItems(2).Text)
+                    ShowdlgSelectProcess(strPath, lviFile.Text, lviFile.SubItems(RenameColumnIndex).Text)
                     If dlgSelect.rbSelectProcess1.Checked Then
                         ' 上書き
                     ElseIf dlgSelect.rbSelectProcess2.Checked Then
                         ' コピー名を作成してリネーム
-                        strNewFilePath = System.IO.Path.Combine(strPath, CreateCopyFile(strPath, lviFile.SubItems(2).Text))
+                        strNewFilePath = System.IO.Path.Combine(strPath, CreateCopyFile(strPath, lviFile.SubItems(RenameColumnIndex).Text))
                     ElseIf dlgSelect.rbSelectProcess3.Checked Then
                         '=====================================================================
                         ' このファイルのリネームを行わない
@@ -2792,7 +2792,7 @@ Public Class frmMain
                 ' リネーム処理
                 '=====================================================================
                 Try
-                    If lviFile.Text.ToLower = lviFile.SubItems(2).Text.ToLower Then
+                    If lviFile.Text.ToLower = lviFile.SubItems(RenameColumnIndex).Text.ToLower Then
                         ' A change of letter case alone goes through a temporary name with
                         ' ".Dummy" appended. On a case-insensitive file system the source and the
                         ' target are the same file, so a direct move would not change the name.
