@@ -442,7 +442,6 @@ Module MainModule
 
         If Not File.Exists(RenamePattern.GetRenamePatternPath(strFileName & ".dat")) Then
             MessageBox.Show("リネームパターン " & strFileName & " が見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            strTargetName = ""
             Return Nothing
         End If
         RenamePattern.LoadFromBinaryFile(strFileName & ".dat")
@@ -519,7 +518,6 @@ Module MainModule
     Public Function GetRenameName1(ByVal strTargetName As String, ByVal intIndex As Integer, ByVal SubKind1 As String, ByVal SubKind2 As String, ByVal SubKind3 As String) As String
         Dim strDate As String
         Dim buf As String
-        Dim intCharLength As Integer
 
         Dim ReturnValue As String = strTargetName
         If intIndex = 1 Then

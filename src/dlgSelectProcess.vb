@@ -45,12 +45,11 @@ Public Class dlgSelectProcess
     End Sub
 
     Private Sub dlgSelectProcess_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim Ret As IntPtr
         Dim TypeInfo As SHFILEINFO = New SHFILEINFO()
         Dim strBuf As String
         ' The icon is taken from the existing file, not from the rename name.
         strBuf = System.IO.Path.Combine(txtFolder.Text, txtFileName.Text)
-        Ret = SHGetFileInfo(strBuf, _
+        SHGetFileInfo(strBuf, _
          0, _
          TypeInfo, _
          Marshal.SizeOf(TypeInfo), _

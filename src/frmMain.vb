@@ -2065,7 +2065,6 @@ Public Class frmMain
         '
         '=====================================================================
         Dim itmListItem As ListViewItemEX
-        Dim dddResult As DragDropEffects
 
         '=====================================================================
         ' ドラッグドロップを開始する
@@ -2079,7 +2078,7 @@ Public Class frmMain
         DragDropFlag = True
         ' DoDragDrop blocks until the drag ends. DragDropFlag stays set so that the MouseUp ending
         ' the drag does not toggle a check flag.
-        dddResult = lvFile.DoDragDrop(e.Item, DragDropEffects.All)
+        lvFile.DoDragDrop(e.Item, DragDropEffects.All)
     End Sub
 
     Private Sub btnFolderClassification_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFolderClassification.Click
@@ -2238,7 +2237,6 @@ Public Class frmMain
         Dim ex As Exception
         Dim itmFile As ListViewItemEX
         Dim strFile As String
-        Dim intFileCount As Integer
 
         ' The placeholder label is shown first, and the preview is freed so the previous file is
         ' unlocked.
@@ -2374,7 +2372,6 @@ Public Class frmMain
         '=====================================================================
         Dim lviReturn As ListViewItemEX
         Dim shellinfo As SHFILEINFO
-        Dim hImg As IntPtr
         Dim icoFile As System.Drawing.Icon
         Dim strExtension As String
 
@@ -2409,7 +2406,7 @@ Public Class frmMain
         '=====================================================================
         shellinfo = New SHFILEINFO
         ' The only part of the result read is hIcon.
-        hImg = SHGetFileInfo(strFile, 0, shellinfo, Marshal.SizeOf(shellinfo), SHGFI_ICON Or SHGFI_SMALLICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_TYPENAME)
+        SHGetFileInfo(strFile, 0, shellinfo, Marshal.SizeOf(shellinfo), SHGFI_ICON Or SHGFI_SMALLICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_TYPENAME)
 
         ' Icons are cached by extension without the dot. All files with the same extension
         ' therefore show the first icon loaded for it, and "JPG" and "jpg" get separate entries.
@@ -2524,7 +2521,6 @@ Public Class frmMain
                     For i = lvFile.Items.IndexOf(itmFile) To lvFile.Items.Count - 1
                         lvFile.Items(i).SubItems(RenameColumnIndex).Text = ""
                     Next
-                    strFileName = ""
                     Exit For
                 Else
                     strFileName = Convert.ToString(NewFileName)
@@ -3010,7 +3006,6 @@ Public Class frmMain
                 '=====================================================================
                 ' エラーがあれば何もしない
                 '=====================================================================
-                strFileName = ""
                 Return Nothing
             End If
 
