@@ -221,9 +221,9 @@ Module MainModule
         ' cut for Explorer.
         Dim effect(3) As Byte
         effect(0) = CType(Flag, Byte)
-        effect(1) = CType(0, Byte)
-        effect(2) = CType(0, Byte)
-        effect(3) = CType(0, Byte)
+        effect(1) = 0
+        effect(2) = 0
+        effect(3) = 0
         Dim ms As New MemoryStream(effect)
         obj.SetData("Preferred DropEffect", ms)
         Clipboard.SetDataObject(obj)

@@ -271,9 +271,9 @@ Public Class dlgRenameSetup
     Private Sub cbRenameCategory_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbRenameCategory.SelectedIndexChanged
         ' All three panels share the same bounds, so exactly one is visible for the chosen
         ' category.
-        pnlCategory1.Visible = Convert.ToBoolean(cbRenameCategory.SelectedIndex = 0)
-        pnlCategory2.Visible = Convert.ToBoolean(cbRenameCategory.SelectedIndex = 1)
-        pnlCategory3.Visible = Convert.ToBoolean(cbRenameCategory.SelectedIndex = 2)
+        pnlCategory1.Visible = (cbRenameCategory.SelectedIndex = 0)
+        pnlCategory2.Visible = (cbRenameCategory.SelectedIndex = 1)
+        pnlCategory3.Visible = (cbRenameCategory.SelectedIndex = 2)
 
         SetRenameSample()
     End Sub

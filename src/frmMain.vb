@@ -264,7 +264,7 @@ Public Class frmMain
         strMessage = strTarget
         ' The folder count covers subfolders only when RenameSubFolderIndex is 1. The confirmation
         ' shows strMessage as it stands after this call.
-        intFolderCount = CheckFolderCount(strMessage, strTarget, Convert.ToBoolean(Settings.Instance.RenameSubFolderIndex = 1))
+        intFolderCount = CheckFolderCount(strMessage, strTarget, Settings.Instance.RenameSubFolderIndex = 1)
 
         strMessage = "以下のフォルダのファイルをリネームします。" & vbCrLf & vbCrLf & _
                                 strMessage & vbCrLf & _
@@ -647,14 +647,13 @@ Public Class frmMain
         Dim strSampleFile As String
 
         strSampleFile = System.IO.Path.Combine(Application.StartupPath, "サンプルファイル.txt")
-        ' The pattern is "Count = 0 = False", which is true when the list is not empty. The first
-        ' listed file replaces the default sample file.
-        If lvFile.Items.Count = 0 = False Then
+        ' When the list is not empty, the first listed file replaces the default sample file.
+        If lvFile.Items.Count <> 0 Then
             strSampleFile = (CType(lvFile.Items.Item(0), ListViewItemEX)).Path
         End If
 
         ' When files are selected, the first selected one wins over the first listed one.
-        If (Not lvFile.SelectedItems Is Nothing) And (lvFile.SelectedItems.Count = 0) = False Then
+        If (Not lvFile.SelectedItems Is Nothing) And lvFile.SelectedItems.Count <> 0 Then
             strSampleFile = (CType(lvFile.SelectedItems.Item(0), ListViewItemEX)).Path
         End If
 
@@ -1072,8 +1071,8 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The pattern is "Count = 0 = False", which is true when at least one item is selected. Paste
-    ''' depends only on whether the clipboard holds a file list, not on the selection.
+    ''' The items that act on files need at least one selected item. Paste depends only on whether
+    ''' the clipboard holds a file list, not on the selection.
     ''' </summary>
     Private Sub cmsFile_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmsFile.Opening
         '=====================================================================
@@ -1090,7 +1089,7 @@ Public Class frmMain
         Dim blEnabledMenuFlag As Boolean
 
         ' アイテムの選択状態に応じてメニューの表示可否を設定する
-        blEnabledMenuFlag = Convert.ToBoolean(lvFile.SelectedItems.Count = 0 = False)
+        blEnabledMenuFlag = (lvFile.SelectedItems.Count <> 0)
         ' Every item that needs a selection shares this flag.
         cmsiOpen.Enabled = blEnabledMenuFlag
         cmsiCut.Enabled = blEnabledMenuFlag
@@ -1098,7 +1097,7 @@ Public Class frmMain
 
         ' 貼り付け状態をチェック
         iData = Clipboard.GetDataObject()
-        cmsiPaste.Enabled = Convert.ToBoolean((iData IsNot Nothing AndAlso iData.GetDataPresent(DataFormats.FileDrop)) = True)
+        cmsiPaste.Enabled = (iData IsNot Nothing AndAlso iData.GetDataPresent(DataFormats.FileDrop))
 
         cmsiUp.Enabled = blEnabledMenuFlag
         cmsiDown.Enabled = blEnabledMenuFlag
@@ -1353,7 +1352,7 @@ Public Class frmMain
                 ' short of Count and touches only patterns.
                 toolItem = CType(cmsRenamePattern.Items.Item(i), ToolStripMenuItem)
 
-                toolItem.Checked = Convert.ToBoolean(toolItem Is e.ClickedItem)
+                toolItem.Checked = (toolItem Is e.ClickedItem)
             Next i
 
             toolItem = CType(e.ClickedItem, ToolStripMenuItem)
@@ -1637,7 +1636,7 @@ Public Class frmMain
             ' The node under the pointer must exist and pass CheckEditFolder with False, which is
             ' the rule for operations that do not rename the folder. Otherwise the drop is
             ' refused.
-            If nodTarget Is Nothing = False AndAlso CheckEditFolder(CType(nodTarget.Tag, ShellItem).Path, False) Then
+            If nodTarget IsNot Nothing AndAlso CheckEditFolder(CType(nodTarget.Tag, ShellItem).Path, False) Then
                 tvFolder.[Select]()
                 ' Selecting the hovered node raises AfterSelect and refills the file list during
                 ' the drag. This is why the dragged items are kept in DragDropData rather than
@@ -1909,7 +1908,7 @@ Public Class frmMain
                 imgOriginalImage.Dispose()
 
             Finally
-                If fsImage Is Nothing = False Then
+                If fsImage IsNot Nothing Then
                     ' The stream is only needed to read the property list. It is closed here,
                     ' before the size check below, whichever branch ran.
                     fsImage.Dispose()
@@ -1991,7 +1990,7 @@ Public Class frmMain
             ' The replacement item keeps the old check flag and is added at the end of the list.
             ' If the new name no longer passes the hidden-file or extension checks,
             ' GetListViewItem returns Nothing and the file drops out of the list.
-            If lviNewFile Is Nothing = False Then
+            If lviNewFile IsNot Nothing Then
                 lvFile.Items.Add(lviNewFile)
             End If
 
@@ -2346,7 +2345,7 @@ Public Class frmMain
             toolitemMenu = New ToolStripMenuItem(Settings.Instance(i))
             ' Only the first pattern added starts checked, because the menu is empty just before
             ' it is added.
-            toolitemMenu.Checked = Convert.ToBoolean(cmsRenamePattern.Items.Count = 0)
+            toolitemMenu.Checked = (cmsRenamePattern.Items.Count = 0)
             cmsRenamePattern.Items.Add(toolitemMenu)
         Next
 

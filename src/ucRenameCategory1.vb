@@ -95,15 +95,15 @@ Public Class ucRenameCategory1
         '********************************************************************************
 
         '上位区分によってコントロールを表示、非表示に設定する
-        Me.lblSubKind1.Visible = CType(Me.cbRenameKind.SelectedIndex = 1, Boolean)        '連番の時のみ表示
+        Me.lblSubKind1.Visible = (Me.cbRenameKind.SelectedIndex = 1)        '連番の時のみ表示
         ' cbSubKind, txtSubKind and the counter controls sit on the same spot, so at most one
         ' group may be visible. For file name and folder name (6, 7) all stay hidden.
-        Me.udSubKind1.Visible = CType(Me.cbRenameKind.SelectedIndex = 1, Boolean)
-        Me.lblSubKind2.Visible = CType(Me.cbRenameKind.SelectedIndex = 1, Boolean)
-        Me.udSubKind2.Visible = CType(Me.cbRenameKind.SelectedIndex = 1, Boolean)
-        Me.cbSubKind.Visible = CType(Me.cbRenameKind.SelectedIndex >= 2, Boolean) _
-                                                     And CType(Me.cbRenameKind.SelectedIndex <= 4, Boolean) '日付の時のみ表示
-        Me.txtSubKind.Visible = CType(Me.cbRenameKind.SelectedIndex = 5, Boolean)     '文字列の時のみ表示
+        Me.udSubKind1.Visible = (Me.cbRenameKind.SelectedIndex = 1)
+        Me.lblSubKind2.Visible = (Me.cbRenameKind.SelectedIndex = 1)
+        Me.udSubKind2.Visible = (Me.cbRenameKind.SelectedIndex = 1)
+        Me.cbSubKind.Visible = (Me.cbRenameKind.SelectedIndex >= 2) _
+                                                     And (Me.cbRenameKind.SelectedIndex <= 4) '日付の時のみ表示
+        Me.txtSubKind.Visible = (Me.cbRenameKind.SelectedIndex = 5)     '文字列の時のみ表示
 
         'ハイライト演出
         If cbRenameKind.SelectedIndex = NothingIndex Then

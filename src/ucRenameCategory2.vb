@@ -60,18 +60,18 @@ Public Class ucRenameCategory2
     Private Sub cbRenameKind_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbRenameKind.SelectedIndexChanged
         ' cbSubKind1, txtSubKind1 and cbSubKind2 share the point (104, 8), so each kind must show
         ' at most one of them.
-        lblSubKind1.Visible = CType((cbRenameKind.SelectedIndex >= 1), Boolean) And _
-                              CType((cbRenameKind.SelectedIndex <= 4), Boolean)
-        lblSubKind2.Visible = CType(cbRenameKind.SelectedIndex = 2, Boolean)
-        cbSubKind1.Visible = CType((cbRenameKind.SelectedIndex >= 1), Boolean) And _
-                             CType((cbRenameKind.SelectedIndex <= 2), Boolean)
-        cbSubKind2.Visible = CType(cbRenameKind.SelectedIndex = 4, Boolean)
-        udSubKind1.Visible = CType((cbRenameKind.SelectedIndex >= 1), Boolean) And _
-                             CType((cbRenameKind.SelectedIndex <= 2), Boolean)
-        udSubKind2.Visible = CType(cbRenameKind.SelectedIndex = 2, Boolean)
-        txtSubKind1.Visible = CType(cbRenameKind.SelectedIndex = 3, Boolean)
-        txtSubKind2.Visible = CType(cbRenameKind.SelectedIndex = 1, Boolean) Or _
-                              CType(cbRenameKind.SelectedIndex = 3, Boolean)
+        lblSubKind1.Visible = (cbRenameKind.SelectedIndex >= 1) And _
+                              (cbRenameKind.SelectedIndex <= 4)
+        lblSubKind2.Visible = (cbRenameKind.SelectedIndex = 2)
+        cbSubKind1.Visible = (cbRenameKind.SelectedIndex >= 1) And _
+                             (cbRenameKind.SelectedIndex <= 2)
+        cbSubKind2.Visible = (cbRenameKind.SelectedIndex = 4)
+        udSubKind1.Visible = (cbRenameKind.SelectedIndex >= 1) And _
+                             (cbRenameKind.SelectedIndex <= 2)
+        udSubKind2.Visible = (cbRenameKind.SelectedIndex = 2)
+        txtSubKind1.Visible = (cbRenameKind.SelectedIndex = 3)
+        txtSubKind2.Visible = (cbRenameKind.SelectedIndex = 1) Or _
+                              (cbRenameKind.SelectedIndex = 3)
         If cbRenameKind.SelectedIndex = 1 Then
             lblSubKind1.Text = "文字目に"
         ElseIf cbRenameKind.SelectedIndex = 2 Then
