@@ -6,7 +6,7 @@
 Public Class dlgRenameSetup
     Private strFilePath As String
     Private strRenamePattern As String
-    Private cmsRenamepattern As ContextMenuStrip
+    Private cmsRenamePattern As ContextMenuStrip
     ''' <summary>
     ''' One control per step of a pattern, RenameProcessCount per kind. The arrays stay empty until
     ''' the SetpnlCategory methods fill them in Load.
@@ -20,12 +20,12 @@ Public Class dlgRenameSetup
         InitializeComponent()
         strFilePath = Path
         strRenamePattern = RenamePattern
-        cmsRenamepattern = cms
+        cmsRenamePattern = cms
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
 
     End Sub
 
-#Region "dlgFileldSetup"
+#Region "dlgRenameSetup"
 
     ''' <summary>
     ''' ロード時の処理
@@ -495,7 +495,7 @@ Public Class dlgRenameSetup
             AddHandler ucKind3(i).cbRenameKind.SelectedIndexChanged, AddressOf cbRenameKind_SelectedIndexChanged
         Next
 
-        For i As Integer = ucKind2.Length - 1 To 0 Step -1
+        For i As Integer = ucKind3.Length - 1 To 0 Step -1
             ucKind3(i).Parent = pnlCategory3
         Next
     End Sub
@@ -542,17 +542,17 @@ Public Class dlgRenameSetup
             Dim isFirstTime As Boolean = True
             For Each uc In ucKind3
                 If uc.cbRenameKind.SelectedIndex = 0 Then Continue For
-                Dim ArrayList As Object
-                ArrayList = GetRenameName(texFileName, uc.cbRenameKind.Text, strFilePath, 0, isFirstTime)
+                Dim NewFileName As Object
+                NewFileName = GetRenameName(texFileName, uc.cbRenameKind.Text, strFilePath, 0, isFirstTime)
                 isFirstTime = False
 
-                If ArrayList Is Nothing Then
+                If NewFileName Is Nothing Then
                     'GetRenameName を１つのだけすればよい。あとは最初の値と比較するかもしれないので、最初のひとつは必ずする
                     texFileName = ""
                     Exit For
                 Else
                     ' Only the output of the last step that runs reaches the preview.
-                    texFileName = Convert.ToString(ArrayList)
+                    texFileName = Convert.ToString(NewFileName)
                 End If
 
             Next
@@ -721,24 +721,24 @@ Public Class dlgRenameSetup
 
         ' The last two menu items are never moved. If the menu has only those two, the pattern
         ' becomes its first item.
-        For i As Integer = 0 To Math.Max(cmsRenamepattern.Items.Count - 3, 0)
+        For i As Integer = 0 To Math.Max(cmsRenamePattern.Items.Count - 3, 0)
             ' The loop stops at an existing entry with the same name or at the last recent slot.
             ' For [A, B, C, x, y], choosing B removes B at index 1 and inserts it at 0, giving [B,
             ' A, C, x, y].
-            If (i >= cmsRenamepattern.Items.Count - 3 Or cmsRenamepattern.Items(i).Text = lbRenamePattern.Text) Then
+            If (i >= cmsRenamePattern.Items.Count - 3 Or cmsRenamePattern.Items(i).Text = lbRenamePattern.Text) Then
                 Dim tsmi As New ToolStripMenuItem(lbRenamePattern.Text)
                 tsmi.Checked = True
                 ' An old item is removed only for a same-name match or when the list is full at
                 ' RenamePatternCount. Otherwise the menu grows by one.
-                If (i = Settings.Instance.RenamePatternCount - 1 Or cmsRenamepattern.Items(i).Text = lbRenamePattern.Text) Then cmsRenamepattern.Items.RemoveAt(i)
-                cmsRenamepattern.Items.Insert(0, tsmi)
+                If (i = Settings.Instance.RenamePatternCount - 1 Or cmsRenamePattern.Items(i).Text = lbRenamePattern.Text) Then cmsRenamePattern.Items.RemoveAt(i)
+                cmsRenamePattern.Items.Insert(0, tsmi)
                 Exit For
             End If
         Next
 
         ' After the insert, only the new top item stays checked.
-        For i As Integer = 1 To cmsRenamepattern.Items.Count - 3
-            CType(cmsRenamepattern.Items(i), ToolStripMenuItem).Checked = False
+        For i As Integer = 1 To cmsRenamePattern.Items.Count - 3
+            CType(cmsRenamePattern.Items(i), ToolStripMenuItem).Checked = False
         Next
 
     End Sub

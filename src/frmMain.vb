@@ -2476,9 +2476,9 @@ Public Class frmMain
         Dim itmFile As ListViewItemEX
         Dim strFileName As String
         Dim NewFileName As Object
-        Dim str拡張子 As String
+        Dim strExtension As String
         Dim i As Integer
-        Dim ErrCount_Renamed As Integer
+        Dim intIndex As Integer
         Dim strSrcFile() As String
 
         ' The progress bar maximum is twice the item count: one step per item for naming and one
@@ -2488,7 +2488,7 @@ Public Class frmMain
         '=====================================================================
         ' 内部パラメータ初期処理
         '=====================================================================
-        ErrCount_Renamed = 0
+        intIndex = 0
         ReDim strSrcFile(lvFile.Items.Count - 1)
         '=====================================================================
         ' リネイムリストに追加されたファイルの名前を 取得 して表示
@@ -2507,7 +2507,7 @@ Public Class frmMain
                 '選択状態なら リネーム名取得処理呼び出し
                 '=====================================================================
                 strFileName = System.IO.Path.GetFileNameWithoutExtension(itmFile.Text)
-                NewFileName = GetRenameName(strFileName, cmsRenamePattern.Items(0).Text, itmFile.Path, ErrCount_Renamed, True)
+                NewFileName = GetRenameName(strFileName, cmsRenamePattern.Items(0).Text, itmFile.Path, intIndex, True)
 
                 '=====================================================================
                 ' エラーがあれば処理を中断する
@@ -2525,18 +2525,18 @@ Public Class frmMain
                     strFileName = Convert.ToString(NewFileName)
 
                     ' 拡張子の大文字・小文字設定に基づいて、拡張子を変換
-                    str拡張子 = System.IO.Path.GetExtension(itmFile.Path)
+                    strExtension = System.IO.Path.GetExtension(itmFile.Path)
                     ' ChangeExtensionIndex 1 forces the extension to upper case and 2 to lower
                     ' case. Any other value keeps it as it is, so "photo.JPG" with index 2 becomes
                     ' ".jpg". GetRenameFileName applies the same rule for subfolders, and the two
                     ' must stay in step.
                     If Settings.Instance.ChangeExtensionIndex = 1 Then
-                        str拡張子 = str拡張子.ToUpper
+                        strExtension = strExtension.ToUpper
                     ElseIf Settings.Instance.ChangeExtensionIndex = 2 Then
-                        str拡張子 = str拡張子.ToLower
+                        strExtension = strExtension.ToLower
                     End If
 
-                    itmFile.SubItems(RenameColumnIndex).Text = strFileName & str拡張子
+                    itmFile.SubItems(RenameColumnIndex).Text = strFileName & strExtension
                     strSrcFile(lvFile.Items.IndexOf(itmFile)) = itmFile.SubItems(RenameColumnIndex).Text
                 End If
             End If
@@ -2988,18 +2988,18 @@ Public Class frmMain
         Dim strNewName() As String
         Dim strFileName As String
         Dim strExtension As String
-        Dim i, ErrCount As Integer
+        Dim i, intIndex As Integer
 
         ReDim strNewName(strFile.Length - 1)
-        ErrCount = 0
+        intIndex = 0
         '=====================================================================
         ' 対象ファイルの新しい名前を取得
         '=====================================================================
         For i = 0 To strFile.Length - 1
 
             strFileName = System.IO.Path.GetFileNameWithoutExtension(strFile(i))
-            ' ErrCount starts at 0 on each call and is shared by all files of this one folder.
-            Dim addName = GetRenameName(strFileName, cmsRenamePattern.Items(0).Text, System.IO.Path.Combine(strPath, strFile(i)), ErrCount, True)
+            ' The sequence index starts at 0 on each call and runs on through the files of this folder.
+            Dim addName = GetRenameName(strFileName, cmsRenamePattern.Items(0).Text, System.IO.Path.Combine(strPath, strFile(i)), intIndex, True)
 
             If addName Is Nothing Then
                 '=====================================================================
