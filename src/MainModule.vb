@@ -367,13 +367,13 @@ Module MainModule
         End If
 
         'フォルダーの数を検索する
-        ReturnValue = buf.Split(Chr(13)).Count
+        ReturnValue = buf.Split(ControlChars.Cr).Count
 
         If ReturnValue >= MaxFolderCount Then
             '最大フォルダー数分を表示するように変更
-            strFolders = buf.Split(Chr(13))
+            strFolders = buf.Split(ControlChars.Cr)
             ReDim Preserve strFolders(MaxFolderCount - 1)
-            buf = String.Join(Chr(13), strFolders) & Chr(13) & Chr(10) & "..."
+            buf = String.Join(ControlChars.Cr, strFolders) & ControlChars.CrLf & "..."
         End If
 
         'フォルダーの数を返す
@@ -395,7 +395,7 @@ Module MainModule
 
         For Each strDir As String In strDirectories
             If buf <> "" Then
-                buf = buf & Chr(13) & Chr(10)
+                buf = buf & ControlChars.CrLf
             End If
             buf = buf & GetTargetFolder(strDir, strDeleteString)
         Next
